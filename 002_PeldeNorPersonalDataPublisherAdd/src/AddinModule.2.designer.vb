@@ -1,0 +1,49 @@
+Partial Public Class AddinModule
+    Inherits AddinExpress.MSO.ADXAddinModule
+
+    Friend WithEvents cmdAdminConfigureCommonListsJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureSettingsJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAutomationJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents sepJournal1 As AddinExpress.MSO.ADXRibbonSeparator
+    Friend WithEvents cmdUpdateJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdDeleteJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdUntagJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdOpenInSharePointJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents dnPublishToJ As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnPublishToFolderJ As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnViewsJ As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnHelpPopupJ As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdHelpTopicsJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdRegisterJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdVideoTourJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdProductPageJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAboutJ As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdHelpIC As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents cmdHelpI As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents DPOSExplorerCalendarContext As AddinExpress.MSO.ADXRibbonTab
+    Friend WithEvents DPOSExplorerCalendarContextGroup As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents dnAdminSettingsCC As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdAdminConfigureListsForFolderCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureCommonListsCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureSettingsCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAutomationCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents sepCalCC1 As AddinExpress.MSO.ADXRibbonSeparator
+    Friend WithEvents cmdUpdateCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdDeleteCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdUntagCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdOpenInSharePointCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents dnPublishToCC As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnPublishToFolderCC As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnViewsCC As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnHelpPopupCC As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdHelpTopicsCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdRegisterCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdVideoTourCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdProductPageCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAboutCC As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdCheckUpdateM As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdCheckUpdateAT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdCheckUpdateK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdCheckUpdateA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdCheckUpdateJ As AddinExpress.MSO.ADXRibbonButton
+End Class

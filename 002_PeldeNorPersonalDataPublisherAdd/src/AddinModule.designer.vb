@@ -1,0 +1,50 @@
+Partial Public Class AddinModule
+    Inherits AddinExpress.MSO.ADXAddinModule
+
+    Friend WithEvents cmdAdminConfigureListsForFolderK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureCommonListsK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureSettingsK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAutomationK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents sepContact1 As AddinExpress.MSO.ADXRibbonSeparator
+    Friend WithEvents cmdUpdateK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdDeleteK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdUntagK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents dnPublishToK As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnPublishToFolderK As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnViewsK As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnHelpPopupK As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdHelpTopicsK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdRegisterK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdVideoTourK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdProductPageK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAboutK As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents DPOSExplorerCalendarGroup As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents dnAdminSettingsA As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdAdminConfigureListsForFolderA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureCommonListsA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureSettingsA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAutomationA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents sepCal1 As AddinExpress.MSO.ADXRibbonSeparator
+    Friend WithEvents cmdUpdateA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdDeleteA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdUntagA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents dnPublishToA As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnPublishToFolderA As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnViewsA As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents dnHelpPopupA As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdHelpTopicsA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdRegisterA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdVideoTourA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdProductPageA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAboutA As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents DPOSExplorerTaskGroup As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents dnAdminSettingsT As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents cmdAdminConfigureListsForFolderT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureCommonListsT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAdminConfigureSettingsT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdAutomationT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents sepTask1 As AddinExpress.MSO.ADXRibbonSeparator
+    Friend WithEvents cmdUpdateT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdDeleteT As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents cmdUntagT As AddinExpress.MSO.ADXRibbonButton
+End Class
