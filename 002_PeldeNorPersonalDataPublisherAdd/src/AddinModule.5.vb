@@ -47,7 +47,7 @@ Partial Public Class AddinModule
                     count = count + 1
                 End If
 
-                Dim strMenuID As String = mVariables.GetKeyNameFolder(cll.EntryID, cll.ListSiteURL, cll.ListName)
+                Dim strMenuID As String = GetKeyNameFolder(cll.EntryID, cll.ListSiteURL, cll.ListName)
 
                 dbbutcall = New ADXCommandBarButton(components)
                 dbPopup.Controls.Add(dbbutcall)
@@ -95,7 +95,7 @@ Partial Public Class AddinModule
                         ct = ct + 1
                     End If
 
-                    Dim strMenuID As String = mVariables.GetKeyName(cll.ListSiteURL, cll.ListName)
+                    Dim strMenuID As String = GetKeyName(cll.ListSiteURL, cll.ListName)
 
                     dbbutcall = New ADXCommandBarButton(components)
                     dbPopup.Controls.Add(dbbutcall)

@@ -108,7 +108,7 @@ Partial Public Class AddinModule
                 End If
 
                 'create the menu item
-640:            keyName = mVariables.GetKeyNameFolder(dic.EntryID, dic.ListSiteURL, dic.ListName)
+640:            keyName = GetKeyNameFolder(dic.EntryID, dic.ListSiteURL, dic.ListName)
 650:            oItem = New ADXRibbonButton(Me.components)
 660:            With oItem
 670:                .Caption = dic.ListName & " (" & dic.ListSiteURL & ")"
@@ -151,7 +151,7 @@ Partial Public Class AddinModule
 
 950:                intConfigCommonFolderCount += 1
 
-960:                keyName = mVariables.GetKeyName(dic.ListSiteURL, dic.ListName)
+960:                keyName = GetKeyName(dic.ListSiteURL, dic.ListName)
 970:                oItem = New ADXRibbonButton(Me.components)
 
 980:                With oItem
@@ -281,7 +281,7 @@ ErrorHandler:
 520:        For Each dic In lists.DicList.Values
 530:            If dic Is Nothing Then Exit For
 540:            intConfigFolderCount = intConfigFolderCount + 1
-550:            keyName = mVariables.GetKeyNameFolder(dic.EntryID, dic.ListSiteURL, dic.ListName)
+550:            keyName = GetKeyNameFolder(dic.EntryID, dic.ListSiteURL, dic.ListName)
 
                 'creating it via runtime cause designtime only allows 10 buttons.commandbarbuttoncollection
 560:            oButton = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
@@ -325,7 +325,7 @@ ErrorHandler:
 860:            For Each dic In listsCommon.DicList.Values
 870:                If dic Is Nothing Then Exit For
 880:                intConfigCommonFolderCount += 1
-890:                keyName = mVariables.GetKeyName(dic.ListSiteURL, dic.ListName)
+890:                keyName = GetKeyName(dic.ListSiteURL, dic.ListName)
 
                     'create the menu item
 900:                oButton = New AddinExpress.MSO.ADXCommandBarButton(Me.components)

@@ -785,8 +785,8 @@ L1:
 
                     'Re-Login
 230:                blnNotEnoughCredential = True
-240:                UserName() = ""
-250:                Password() = ""
+240:                UserName = ""
+250:                Password = ""
 260:                AuthenticationMode = SPAuthenticationMode.Auto
 270:                If ServerPath <> "" Then
 280:                    SaveCredential(ServerPath)

@@ -858,7 +858,7 @@ ErrorHandler:
 
         ' Month and day are not zero-padded: 5 August 2012 gives "2012-8-5", so these strings do
         ' not sort in date order.
-        Temp = CStr(Year(dtDate)) & "-" & Month(dtDate) & "-" & Day(dtDate)
+        Temp = CStr(Year(dtDate)) & "-" & Month(dtDate) & "-" & dtDate.Day
         strReturnString = Temp
         ToTeamTimeSheetDateFormat = strReturnString
         Exit Function

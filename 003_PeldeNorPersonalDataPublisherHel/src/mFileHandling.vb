@@ -234,7 +234,7 @@ L0:
         'Get the folder where the app is present  
 10:     On Error GoTo L0
         Dim strFolderPath As String = System.Reflection.Assembly.GetExecutingAssembly().CodeBase
-20:     strFolderPath = Replace(strFolderPath, "file:///", "")
+20:     strFolderPath = New Uri(strFolderPath).LocalPath
 30:     strFolderPath = Replace(strFolderPath, "/", "\")
 40:     strFolderPath = fncGetFolderPath(strFolderPath)
 50:     GetAppFolderPath = strFolderPath

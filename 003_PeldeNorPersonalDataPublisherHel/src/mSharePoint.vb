@@ -225,7 +225,7 @@ L0:
                         "* AllowDeletion=*TRUE* Sealed=*FALSE* Mult=*TRUE*/>"
 
 60:     ReturnValue = ReturnValue & "</Method>"
-70:     UserField = Replace(ReturnValue, "*", Chr$(34))
+70:     UserField = Replace(ReturnValue, "*", Chr(34))
 
 80:     Exit Function
 
@@ -242,7 +242,7 @@ L0:
                         "* DisplayName=*" & strDisplayName & _
                         "* AllowDeletion=*TRUE* Sealed=*FALSE* Mult=*TRUE*/>"
 50:     ReturnValue = ReturnValue & "</Method>"
-60:     UserMultiField = Replace(ReturnValue, "*", Chr$(34))
+60:     UserMultiField = Replace(ReturnValue, "*", Chr(34))
 
 70:     Exit Function
 
@@ -295,7 +295,7 @@ L0:
 230:    End If
 
 240:    ReturnValue = ReturnValue & "</Method>"
-250:    ReturnValue = Replace(ReturnValue, "*", Chr$(34))
+250:    ReturnValue = Replace(ReturnValue, "*", Chr(34))
 260:    NewFieldSP = ReturnValue
 
 270:    Exit Function
@@ -1063,7 +1063,7 @@ L0:
 70:         If (c = ControlChars.Tab) OrElse _
                (c = ControlChars.Lf) OrElse _
                (c = ControlChars.Cr) OrElse _
-               ((c >= ControlChars.Space) AndAlso (c <= ChrW(&HD7FF))) OrElse _
+               ((c >= " "c) AndAlso (c <= ChrW(&HD7FF))) OrElse _
                ((c >= ChrW(&HE000)) AndAlso (c <= ChrW(&HFFFD))) OrElse _
                ((AscW(c) >= &H10000) AndAlso (AscW(c) <= &H10FFFF)) Then
 

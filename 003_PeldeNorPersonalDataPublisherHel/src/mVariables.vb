@@ -54,10 +54,34 @@ Public Module mVariables
     Public SelectedKey As String
 
     Enum enActionMode
-        NewItem
-        UpdateItem
-        DeleteItem
-        WholeFolder
+        PublishItems
+        ProcessItem
+        DeleteItems
+        ProcessFolder
+    End Enum
+
+    ''' <summary>
+    ''' Sent through the pipe when a mapping change must be synced by the add-in.
+    ''' </summary>
+    Enum SyncProcessStatus
+        COMPLETED = 0
+    End Enum
+
+    ''' <summary>
+    ''' The values of intMoveCopyProcessedItemsTo that the settings form stores; 0 leaves the item.
+    ''' </summary>
+    Enum CopyMoveTo
+        CopytoCurrentFolderSubfolder = 1
+        MovetoCurrentFolderSubfolder = 2
+        CopytoOtherMailFolder = 3
+        MovetoOtherMailFolder = 4
+    End Enum
+
+    ''' <summary>
+    ''' intHideProgressBar: 0 shows the progress window, a checked box (-1) hides it.
+    ''' </summary>
+    Enum ConsentHideProgressBar
+        No = 0
     End Enum
 
     Enum enDefaultFolderMode
@@ -83,6 +107,22 @@ Public Module mVariables
 
     Public Function GetKeyNameFolder(ByVal EntryID As String, ByVal SiteURL As String, ByVal Listname As String)
         GetKeyNameFolder = LCase(EntryID & "-" & SiteURL & "-" & Listname)
+    End Function
+    ''' <summary>
+    ''' Key of a monitored folder's list as shown in the automation grid: "Name (SiteURL)" gives the
+    ''' folder key, "Common List - Name (SiteURL)" the common one. "" when the folder is not found.
+    ''' </summary>
+    Public Function GetKeyForSelectedList(ByVal strFolderPath As String, ByVal strSelectedList As String) As String
+        Dim intPos As Integer = InStrRev(strSelectedList, " (")
+        If intPos = 0 Or Right(strSelectedList, 1) <> ")" Then Return ""
+        Dim strSiteURL As String = Mid(strSelectedList, intPos + 2, Len(strSelectedList) - intPos - 2)
+        Dim strListName As String = Left(strSelectedList, intPos - 1)
+        If Left(strListName, 14) = "Common List - " Then Return GetKeyName(strSiteURL, Mid(strListName, 15))
+        Dim oufFolder As Outlook.MAPIFolder = Nothing
+        On Error Resume Next
+        oufFolder = funcFolderFromPath(strFolderPath, False)
+        If oufFolder Is Nothing Then Return ""
+        Return GetKeyNameFolder(oufFolder.EntryID, strSiteURL, strListName)
     End Function
     Public CommonConfiguredLists As cConfiguredLists
 End Module

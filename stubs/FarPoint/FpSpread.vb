@@ -151,7 +151,8 @@ Namespace FarPoint.Win.Spread
                 For Each objData As CellData In objSheet.RowList(r).Cells
                     objRow.Cells.Add(NewCell(objData))
                 Next
-                If objSheet.RowList(r).Height > 0 Then objRow.Height = objSheet.RowList(r).Height
+                ' Under Mono a row lower than its font height plus 5 shows no text.
+                If objSheet.RowList(r).Height > 0 Then objRow.Height = Math.Max(objSheet.RowList(r).Height, grid.Font.Height + 5)
                 grid.Rows.Add(objRow)
                 For c As Integer = 0 To objSheet.ColumnCount - 1
                     ShowData(grid.Rows(r).Cells(c), objSheet.RowList(r).Cells(c))
@@ -212,11 +213,10 @@ Namespace FarPoint.Win.Spread
 
         Private Shared Function ToAlignment(ByVal value As CellHorizontalAlignment) As DataGridViewContentAlignment
             Select Case value
-                Case CellHorizontalAlignment.Left : Return DataGridViewContentAlignment.MiddleLeft
                 Case CellHorizontalAlignment.Center : Return DataGridViewContentAlignment.MiddleCenter
                 Case CellHorizontalAlignment.Right : Return DataGridViewContentAlignment.MiddleRight
             End Select
-            Return DataGridViewContentAlignment.NotSet
+            Return DataGridViewContentAlignment.MiddleLeft
         End Function
 
         Friend Function SelectionOf(ByVal index As Integer) As CellRange
@@ -236,8 +236,8 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>A check-box click lands in the sheet at once, not when the cell is left.</summary>
-        Private Sub grid_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grid.CurrentCellDirtyStateChanged
-            If grid.IsCurrentCellDirty AndAlso TypeOf grid.CurrentCell Is DataGridViewCheckBoxCell Then grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        Private Sub grid_CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grid.CellContentClick
+            If e.RowIndex >= 0 AndAlso TypeOf grid.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewCheckBoxCell Then grid.EndEdit()
         End Sub
 
         ''' <summary>The ListControl may be filled after the cell type is set, so the items are read again on opening.</summary>

@@ -1,0 +1,1708 @@
+' Stands in for: Outlook's item types MailItem, PostItem, ContactItem, AppointmentItem, TaskItem,
+' JournalItem, NoteItem and ReportItem (Microsoft.Office.Interop.Outlook), with the properties the
+' project reads and writes (early or late bound) and those ItemProperties lists for each type. A
+' property never set reads as its empty value: "" / 0 / #1/1/4501# / False, as in Outlook.
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports System.Text.RegularExpressions
+Imports System.Xml.Linq
+
+''' <summary>A built-in property: name, Outlook type, and kind letter (see Store.ParseValue).</summary>
+Friend Class PropDef
+    Friend ReadOnly Name As String
+    Friend ReadOnly Type As OlUserPropertyType
+    Friend ReadOnly Kind As Char
+
+    Friend Sub New(ByVal n As String, ByVal t As Integer, ByVal k As Char)
+        Name = n
+        Type = CType(t, OlUserPropertyType)
+        Kind = k
+    End Sub
+End Class
+
+''' <summary>What every item type has: the common properties, collections and methods.</summary>
+Public MustInherit Class OutlookItem
+    Friend Store As Store
+    Friend EntryIdValue As String = ""
+    Friend Folder As MAPIFolder
+    Friend PendingFolder As MAPIFolder
+    ''' <summary>Changed here since the last save; a reload leaves it as it is.</summary>
+    Friend Dirty As Boolean
+    Friend IsDeleted As Boolean
+    ''' <summary>The item as last saved or read, as written to the store file.</summary>
+    Friend SavedXml As XElement
+    Friend ReadOnly Props As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    Friend ReadOnly UserProps As New List(Of UserProperty)
+    Friend ReadOnly AttachmentList As New List(Of Attachment)
+    Private userPropertiesObject As UserProperties
+    Private attachmentsObject As Attachments
+
+    Friend MustOverride ReadOnly Property Kind As ItemKind
+    ''' <summary>The built-in properties of this type beyond the common ones, in ItemProperties order.</summary>
+    Friend MustOverride ReadOnly Property Defs As PropDef()
+
+    Friend Shared ReadOnly CommonDefs As PropDef() = {
+        New PropDef("Subject", 1, "S"c), New PropDef("Body", 1, "S"c), New PropDef("CreationTime", 5, "D"c),
+        New PropDef("LastModificationTime", 5, "D"c), New PropDef("MessageClass", 1, "S"c), New PropDef("EntryID", 1, "S"c),
+        New PropDef("Categories", 11, "S"c), New PropDef("Importance", 20, "I"c),
+        New PropDef("Sensitivity", 20, "I"c), New PropDef("BillingInformation", 1, "S"c),
+        New PropDef("Companies", 1, "S"c), New PropDef("Mileage", 1, "S"c), New PropDef("UnRead", 6, "B"c)}
+
+    Private Shared ReadOnly DefCache As New Dictionary(Of Type, List(Of PropDef))
+
+    ''' <summary>All built-in properties that ItemProperties lists for this item, in order.</summary>
+    Friend Function AllDefs() As List(Of PropDef)
+        SyncLock DefCache
+            Dim l As List(Of PropDef) = Nothing
+            If Not DefCache.TryGetValue(Me.GetType(), l) Then
+                l = New List(Of PropDef)(CommonDefs)
+                l.AddRange(Defs)
+                l.Add(New PropDef("Attachments", 0, "O"c))
+                DefCache(Me.GetType()) = l
+            End If
+            Return l
+        End SyncLock
+    End Function
+
+    Friend Function FindDef(ByVal name As String) As PropDef
+        Return AllDefs().FirstOrDefault(Function(d) String.Equals(d.Name, name, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    Private Function KindOf(ByVal name As String) As Char
+        Dim d As PropDef = FindDef(name)
+        If d Is Nothing OrElse d.Kind = "O"c Then Return "S"c
+        Return d.Kind
+    End Function
+
+    ' ---------------------------------------------------------------- stored values
+
+    Friend Function GetValue(ByVal name As String) As Object
+        Store.Refresh()
+        SyncLock Store.Gate
+            Dim v As Object = Nothing
+            If Props.TryGetValue(name, v) Then Return v
+        End SyncLock
+        Return Store.EmptyValue(KindOf(name))
+    End Function
+
+    Friend Sub SetValue(ByVal name As String, ByVal value As Object)
+        Dim k As Char = KindOf(name)
+        SyncLock Store.Gate
+            If value Is Nothing Then
+                Props.Remove(name)
+            Else
+                Props(name) = Store.ConvertTo(value, k)
+            End If
+            Dirty = True
+        End SyncLock
+    End Sub
+
+    Private Function Has(ByVal name As String) As Boolean
+        Store.Refresh()
+        SyncLock Store.Gate
+            Return Props.ContainsKey(name)
+        End SyncLock
+    End Function
+
+    ''' <summary>A built-in property by name, through the typed member when there is one (ItemProperty.Value).</summary>
+    Friend Function GetByName(ByVal name As String) As Object
+        Dim pi As PropertyInfo = FindMember(name)
+        If pi IsNot Nothing Then Return pi.GetValue(Me, Nothing)
+        Return GetValue(name)
+    End Function
+
+    Friend Sub SetByName(ByVal name As String, ByVal value As Object)
+        Dim pi As PropertyInfo = FindMember(name)
+        If pi Is Nothing Then
+            SetValue(name, value)
+        ElseIf Not pi.CanWrite Then
+            Throw New COMException("The property " & name & " is read-only.")
+        Else
+            pi.SetValue(Me, Microsoft.VisualBasic.CompilerServices.Conversions.ChangeType(value, pi.PropertyType), Nothing)
+        End If
+    End Sub
+
+    Private Function FindMember(ByVal name As String) As PropertyInfo
+        For Each pi As PropertyInfo In Me.GetType().GetProperties(BindingFlags.Public Or BindingFlags.Instance)
+            If String.Equals(pi.Name, name, StringComparison.OrdinalIgnoreCase) AndAlso pi.GetIndexParameters().Length = 0 Then Return pi
+        Next
+        Return Nothing
+    End Function
+
+    ' ---------------------------------------------------------------- body text and HTML
+
+    Friend Shared Function TextToHtml(ByVal text As String) As String
+        Return "<html><body>" & Net.WebUtility.HtmlEncode(text).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>") & "</body></html>"
+    End Function
+
+    Friend Shared Function HtmlToText(ByVal html As String) As String
+        Dim s As String = Regex.Replace(html, "<(head|style|script)[^>]*>.*?</\1>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        s = Regex.Replace(s, "<br\s*/?>|</p>|</div>|</tr>", vbCrLf, RegexOptions.IgnoreCase)
+        s = Regex.Replace(s, "<[^>]*>", "")
+        Return Net.WebUtility.HtmlDecode(s).Trim()
+    End Function
+
+    ''' <summary>The HTML body: as set, or made from the plain body.</summary>
+    Friend Function GetHtml() As String
+        If Has("HTMLBody") Then Return CStr(GetValue("HTMLBody"))
+        Dim b As String = Body
+        If b = "" Then Return ""
+        Return TextToHtml(b)
+    End Function
+
+    ''' <summary>Sets the HTML body; the plain body follows, and the format becomes HTML.</summary>
+    Friend Sub SetHtml(ByVal html As String)
+        SyncLock Store.Gate
+            Props("HTMLBody") = If(html, "")
+            Props("Body") = HtmlToText(If(html, ""))
+            Props("BodyFormat") = CInt(OlBodyFormat.olFormatHTML)
+            Dirty = True
+        End SyncLock
+    End Sub
+
+    ' ---------------------------------------------------------------- common properties
+
+    Public Overridable Property Subject As String
+        Get
+            Return CStr(GetValue("Subject"))
+        End Get
+        Set(ByVal value As String)
+            SetValue("Subject", value)
+        End Set
+    End Property
+
+    ''' <summary>The plain body; on an item with an HTML body, setting it replaces the HTML too.</summary>
+    Public Property Body As String
+        Get
+            If Not Has("Body") AndAlso Has("HTMLBody") Then Return HtmlToText(CStr(GetValue("HTMLBody")))
+            Return CStr(GetValue("Body"))
+        End Get
+        Set(ByVal value As String)
+            SyncLock Store.Gate
+                Props("Body") = If(value, "")
+                If Props.ContainsKey("HTMLBody") Then Props("HTMLBody") = TextToHtml(If(value, ""))
+                Dirty = True
+            End SyncLock
+        End Set
+    End Property
+
+    Public ReadOnly Property CreationTime As Date
+        Get
+            Return CDate(GetValue("CreationTime"))
+        End Get
+    End Property
+
+    Public ReadOnly Property LastModificationTime As Date
+        Get
+            Return CDate(GetValue("LastModificationTime"))
+        End Get
+    End Property
+
+    Public Property MessageClass As String
+        Get
+            Return CStr(GetValue("MessageClass"))
+        End Get
+        Set(ByVal value As String)
+            SetValue("MessageClass", value)
+        End Set
+    End Property
+
+    ''' <summary>"" until the item is saved.</summary>
+    Public ReadOnly Property EntryID As String
+        Get
+            Return EntryIdValue
+        End Get
+    End Property
+
+    ''' <summary>The folder holding the item (for an unsaved item: the folder Save will use).</summary>
+    Public ReadOnly Property Parent As Object
+        Get
+            Store.Refresh()
+            If Folder IsNot Nothing Then Return Folder
+            Return PendingFolder
+        End Get
+    End Property
+
+    Public Property Categories As String
+        Get
+            Return CType(GetValue("Categories"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Categories", value)
+        End Set
+    End Property
+
+    Public Property Importance As Integer
+        Get
+            Return CType(GetValue("Importance"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Importance", value)
+        End Set
+    End Property
+
+    Public Property Sensitivity As Integer
+        Get
+            Return CType(GetValue("Sensitivity"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Sensitivity", value)
+        End Set
+    End Property
+
+    Public Property BillingInformation As String
+        Get
+            Return CType(GetValue("BillingInformation"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BillingInformation", value)
+        End Set
+    End Property
+
+    Public Property Companies As String
+        Get
+            Return CType(GetValue("Companies"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Companies", value)
+        End Set
+    End Property
+
+    Public Property Mileage As String
+        Get
+            Return CType(GetValue("Mileage"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Mileage", value)
+        End Set
+    End Property
+
+    Public Property UnRead As Boolean
+        Get
+            Return CType(GetValue("UnRead"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("UnRead", value)
+        End Set
+    End Property
+    Public ReadOnly Property Attachments As Attachments
+        Get
+            If attachmentsObject Is Nothing Then attachmentsObject = New Attachments(Me)
+            Return attachmentsObject
+        End Get
+    End Property
+
+    Public ReadOnly Property UserProperties As UserProperties
+        Get
+            If userPropertiesObject Is Nothing Then userPropertiesObject = New UserProperties(Me)
+            Return userPropertiesObject
+        End Get
+    End Property
+
+    ''' <summary>The built-in properties of the type, then the item's user properties (Item: 0-based or name).</summary>
+    Public ReadOnly Property ItemProperties As ItemProperties
+        Get
+            Return New ItemProperties(Me)
+        End Get
+    End Property
+
+    ' ---------------------------------------------------------------- saving, reading back
+
+    Friend Function ToXml() As XElement
+        SyncLock Store.Gate
+            Dim e As New XElement("Item", New XAttribute("entryId", EntryIdValue), New XAttribute("class", CStr(GetValue("MessageClass"))))
+            For Each kv As KeyValuePair(Of String, Object) In Props
+                If Not String.Equals(kv.Key, "MessageClass", StringComparison.OrdinalIgnoreCase) Then
+                    e.Add(New XElement(kv.Key, Store.FormatValue(kv.Value)))
+                End If
+            Next
+            For Each u As UserProperty In UserProps
+                e.Add(New XElement("UserProperty", New XAttribute("name", u.NameValue), New XAttribute("type", CInt(u.TypeValue)), Store.FormatValue(u.ValueRaw)))
+            Next
+            For Each a As Attachment In AttachmentList
+                Dim ae As New XElement("Attachment", New XAttribute("fileName", a.FileNameValue), Convert.ToBase64String(a.Data))
+                If a.ContentId <> "" Then ae.Add(New XAttribute("contentId", a.ContentId))
+                e.Add(ae)
+            Next
+            Return e
+        End SyncLock
+    End Function
+
+    Friend Sub LoadFrom(ByVal e As XElement)
+        Props.Clear()
+        Dim cls As XAttribute = e.Attribute("class")
+        Props("MessageClass") = If(cls Is Nothing, Store.DefaultClass(Kind), cls.Value)
+        Dim users As New List(Of UserProperty)
+        Dim atts As New List(Of Attachment)
+        For Each c As XElement In e.Elements()
+            Select Case c.Name.LocalName
+                Case "UserProperty"
+                    Dim n As String = If(c.Attribute("name") Is Nothing, "", c.Attribute("name").Value)
+                    Dim t As OlUserPropertyType = OlUserPropertyType.olText
+                    If c.Attribute("type") IsNot Nothing Then t = CType(CInt(c.Attribute("type").Value), OlUserPropertyType)
+                    Dim u As UserProperty = UserProps.FirstOrDefault(Function(x) String.Equals(x.NameValue, n, StringComparison.OrdinalIgnoreCase))
+                    If u Is Nothing Then u = New UserProperty(Me, n, t)
+                    u.TypeValue = t
+                    u.ValueRaw = Store.ParseValue(c.Value, Store.KindOfUserType(t))
+                    users.Add(u)
+                Case "Attachment"
+                    Dim fn As String = If(c.Attribute("fileName") Is Nothing, "attachment", c.Attribute("fileName").Value)
+                    Dim cid As String = If(c.Attribute("contentId") Is Nothing, "", c.Attribute("contentId").Value)
+                    atts.Add(New Attachment(Me, fn, cid, Convert.FromBase64String(c.Value)))
+                Case Else
+                    Props(c.Name.LocalName) = Store.ParseValue(c.Value, KindOf(c.Name.LocalName))
+            End Select
+        Next
+        UserProps.Clear()
+        UserProps.AddRange(users)
+        AttachmentList.Clear()
+        AttachmentList.AddRange(atts)
+        Dirty = False
+    End Sub
+
+    ''' <summary>Puts the item (as it is now) into the folder and records it as saved (inside Store.Change).</summary>
+    Friend Sub CommitTo(ByVal target As MAPIFolder, ByVal pending As List(Of PendingAdd))
+        Dim arriving As Boolean = Folder IsNot target
+        Dim now As DateTime = DateTime.Now
+        now = now.AddTicks(-(now.Ticks Mod TimeSpan.TicksPerSecond))
+        If EntryIdValue = "" Then EntryIdValue = Store.NewId()
+        If Not Props.ContainsKey("CreationTime") Then Props("CreationTime") = now
+        Props("LastModificationTime") = now
+        If arriving Then
+            If Folder IsNot Nothing Then Folder.ItemList.Remove(Me)
+            target.ItemList.Add(Me)
+            If target.ItemsObject IsNot Nothing AndAlso target.ItemsObject.HasItemAddHandlers Then
+                pending.Add(New PendingAdd With {.Target = target.ItemsObject, .Item = Me})
+            End If
+        End If
+        Folder = target
+        PendingFolder = Nothing
+        IsDeleted = False
+        Store.ItemsById(EntryIdValue) = Me
+        SavedXml = ToXml()
+        Dirty = False
+    End Sub
+
+    Friend Function SaveTargetLocked() As MAPIFolder
+        If Folder IsNot Nothing Then Return Folder
+        If PendingFolder IsNot Nothing AndAlso Store.FoldersById.ContainsKey(PendingFolder.EntryIdValue) Then Return PendingFolder
+        Return Store.DefaultFolderLocked(Store.DefaultFolderFor(Kind))
+    End Function
+
+    ''' <summary>Writes the item to the store; a new item goes to its folder (CreateItem: the default folder of its type).</summary>
+    Public Sub Save()
+        Store.Change(Sub(p) CommitTo(SaveTargetLocked(), p))
+    End Sub
+
+    ''' <summary>Moves the item to Deleted Items; in Deleted Items (or unsaved) it is gone for good.</summary>
+    Public Sub Delete()
+        Store.Inspectors.CloseFor(Me)
+        If EntryIdValue = "" OrElse IsDeleted Then
+            IsDeleted = True
+            Return
+        End If
+        Store.Change(Sub(p)
+                         If IsDeleted Then Return
+                         Dim bin As MAPIFolder = Store.DefaultFolderLocked(OlDefaultFolders.olFolderDeletedItems)
+                         If Folder Is bin Then
+                             Folder.ItemList.Remove(Me)
+                             Store.ItemsById.Remove(EntryIdValue)
+                             PendingFolder = Folder
+                             Folder = Nothing
+                             IsDeleted = True
+                         Else
+                             If Dirty AndAlso SavedXml IsNot Nothing Then LoadFrom(SavedXml)
+                             CommitTo(bin, p)
+                         End If
+                     End Sub)
+    End Sub
+
+    ''' <summary>A saved copy in the same folder.</summary>
+    Public Function Copy() As Object
+        Dim c As OutlookItem = Store.NewItemObject(Kind)
+        SyncLock Store.Gate
+            For Each kv As KeyValuePair(Of String, Object) In Props
+                If Not String.Equals(kv.Key, "CreationTime", StringComparison.OrdinalIgnoreCase) Then c.Props(kv.Key) = kv.Value
+            Next
+            For Each u As UserProperty In UserProps
+                Dim cu As New UserProperty(c, u.NameValue, u.TypeValue)
+                cu.ValueRaw = u.ValueRaw
+                c.UserProps.Add(cu)
+            Next
+            For Each a As Attachment In AttachmentList
+                c.AttachmentList.Add(New Attachment(c, a.FileNameValue, a.ContentId, a.Data))
+            Next
+        End SyncLock
+        Store.Change(Sub(p) c.CommitTo(SaveTargetLocked(), p))
+        Return c
+    End Function
+
+    ''' <summary>Moves (and saves) the item; returns it (same object, same EntryID).</summary>
+    Public Function Move(ByVal DestFldr As MAPIFolder) As Object
+        Store.Change(Sub(p) CommitTo(DestFldr, p))
+        Return Me
+    End Function
+
+    ''' <summary>Closes the item's inspector; olSave/olPromptForSave save changes, olDiscard drops them.</summary>
+    Public Sub Close(ByVal SaveMode As OlInspectorClose)
+        If SaveMode = OlInspectorClose.olDiscard Then
+            SyncLock Store.Gate
+                If Dirty AndAlso SavedXml IsNot Nothing Then LoadFrom(SavedXml)
+            End SyncLock
+        ElseIf Dirty OrElse EntryIdValue = "" Then
+            Save()
+        End If
+        Store.Inspectors.CloseFor(Me)
+    End Sub
+
+    ''' <summary>Opens the item in an inspector (Application.ActiveInspector; Inspectors.NewInspector).</summary>
+    Public Sub Display(Optional ByVal Modal As Object = Nothing)
+        Store.Inspectors.Show(Me)
+    End Sub
+
+    ''' <summary>Writes the item to a file: olTXT/olRTF/olDoc as text, olHTML as HTML, the rest (olMSG) as the item's store XML.</summary>
+    Public Sub SaveAs(ByVal Path As String, Optional ByVal Type As Object = Nothing)
+        Dim t As OlSaveAsType = OlSaveAsType.olMSG
+        If Type IsNot Nothing AndAlso Not TypeOf Type Is System.Reflection.Missing Then t = CType(CInt(Type), OlSaveAsType)
+        Select Case t
+            Case OlSaveAsType.olTXT, OlSaveAsType.olRTF, OlSaveAsType.olDoc
+                File.WriteAllText(Path, "Subject: " & Subject & vbCrLf & vbCrLf & Body)
+            Case OlSaveAsType.olHTML
+                File.WriteAllText(Path, GetHtml())
+            Case Else
+                ToXml().Save(Path)
+        End Select
+    End Sub
+End Class
+
+Public Class MailItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Mail
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("To", 1, "S"c), New PropDef("CC", 1, "S"c), New PropDef("BCC", 1, "S"c),
+        New PropDef("SenderName", 1, "S"c), New PropDef("SenderEmailAddress", 1, "S"c),
+        New PropDef("SentOn", 5, "D"c), New PropDef("ReceivedTime", 5, "D"c), New PropDef("FlagRequest", 1, "S"c),
+        New PropDef("FlagDueBy", 5, "D"c), New PropDef("FlagIcon", 20, "I"c),
+        New PropDef("ReadReceiptRequested", 6, "B"c), New PropDef("ReplyRecipientNames", 1, "S"c),
+        New PropDef("ConversationTopic", 1, "S"c), New PropDef("DownloadState", 20, "I"c),
+        New PropDef("ExpiryTime", 5, "D"c), New PropDef("DeferredDeliveryTime", 5, "D"c),
+        New PropDef("HTMLBody", 1, "S"c), New PropDef("BodyFormat", 20, "I"c), New PropDef("FlagStatus", 20, "I"c),
+        New PropDef("Recipients", 0, "O"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    Public Property [To] As String
+        Get
+            Return CType(GetValue("To"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("To", value)
+        End Set
+    End Property
+
+    Public Property CC As String
+        Get
+            Return CType(GetValue("CC"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("CC", value)
+        End Set
+    End Property
+
+    Public Property BCC As String
+        Get
+            Return CType(GetValue("BCC"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BCC", value)
+        End Set
+    End Property
+
+    Public Property SenderName As String
+        Get
+            Return CType(GetValue("SenderName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("SenderName", value)
+        End Set
+    End Property
+
+    Public Property SenderEmailAddress As String
+        Get
+            Return CType(GetValue("SenderEmailAddress"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("SenderEmailAddress", value)
+        End Set
+    End Property
+
+    Public Property SentOn As Date
+        Get
+            Return CType(GetValue("SentOn"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("SentOn", value)
+        End Set
+    End Property
+
+    Public Property ReceivedTime As Date
+        Get
+            Return CType(GetValue("ReceivedTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("ReceivedTime", value)
+        End Set
+    End Property
+
+    Public Property FlagRequest As String
+        Get
+            Return CType(GetValue("FlagRequest"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("FlagRequest", value)
+        End Set
+    End Property
+
+    Public Property FlagDueBy As Date
+        Get
+            Return CType(GetValue("FlagDueBy"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("FlagDueBy", value)
+        End Set
+    End Property
+
+    Public Property FlagIcon As Integer
+        Get
+            Return CType(GetValue("FlagIcon"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("FlagIcon", value)
+        End Set
+    End Property
+
+    Public Property ReadReceiptRequested As Boolean
+        Get
+            Return CType(GetValue("ReadReceiptRequested"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("ReadReceiptRequested", value)
+        End Set
+    End Property
+
+    Public Property ReplyRecipientNames As String
+        Get
+            Return CType(GetValue("ReplyRecipientNames"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("ReplyRecipientNames", value)
+        End Set
+    End Property
+
+    Public Property ConversationTopic As String
+        Get
+            Return CType(GetValue("ConversationTopic"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("ConversationTopic", value)
+        End Set
+    End Property
+
+    Public Property DownloadState As Integer
+        Get
+            Return CType(GetValue("DownloadState"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("DownloadState", value)
+        End Set
+    End Property
+
+    Public Property ExpiryTime As Date
+        Get
+            Return CType(GetValue("ExpiryTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("ExpiryTime", value)
+        End Set
+    End Property
+
+    Public Property DeferredDeliveryTime As Date
+        Get
+            Return CType(GetValue("DeferredDeliveryTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("DeferredDeliveryTime", value)
+        End Set
+    End Property
+    Public Property HTMLBody As String
+        Get
+            Return GetHtml()
+        End Get
+        Set(ByVal value As String)
+            SetHtml(value)
+        End Set
+    End Property
+
+    Public Property BodyFormat As OlBodyFormat
+        Get
+            Return BodyFormatOf(Me)
+        End Get
+        Set(ByVal value As OlBodyFormat)
+            SetBodyFormat(Me, value)
+        End Set
+    End Property
+
+    Public Property FlagStatus As OlFlagStatus
+        Get
+            Return CType(GetValue("FlagStatus"), OlFlagStatus)
+        End Get
+        Set(ByVal value As OlFlagStatus)
+            SetValue("FlagStatus", CInt(value))
+        End Set
+    End Property
+
+    ''' <summary>Read from To, CC and BCC.</summary>
+    Public ReadOnly Property Recipients As Recipients
+        Get
+            Return New Recipients(Store, [To], CC, BCC)
+        End Get
+    End Property
+
+    ''' <summary>Sends the mail: it goes to Sent Items with its recipients (To/CC/BCC must not all be empty).</summary>
+    Public Sub Send()
+        If Trim([To] & CC & BCC) = "" Then Throw New COMException("Outlook does not recognize one or more names.")
+        Store.Change(Sub(p)
+                         Dim now As DateTime = DateTime.Now
+                         Props("SentOn") = now.AddTicks(-(now.Ticks Mod TimeSpan.TicksPerSecond))
+                         If Not Props.ContainsKey("SenderName") Then Props("SenderName") = Store.UserName
+                         If Not Props.ContainsKey("SenderEmailAddress") Then Props("SenderEmailAddress") = Store.UserAddress
+                         CommitTo(Store.DefaultFolderLocked(OlDefaultFolders.olFolderSentMail), p)
+                     End Sub)
+        Store.Inspectors.CloseFor(Me)
+    End Sub
+
+    Friend Shared Function BodyFormatOf(ByVal it As OutlookItem) As OlBodyFormat
+        Dim v As Object = Nothing
+        it.Store.Refresh()
+        SyncLock it.Store.Gate
+            If it.Props.TryGetValue("BodyFormat", v) Then Return CType(CInt(v), OlBodyFormat)
+            If it.Props.ContainsKey("HTMLBody") Then Return OlBodyFormat.olFormatHTML
+        End SyncLock
+        Return OlBodyFormat.olFormatPlain
+    End Function
+
+    Friend Shared Sub SetBodyFormat(ByVal it As OutlookItem, ByVal value As OlBodyFormat)
+        Dim b As String = it.Body
+        SyncLock it.Store.Gate
+            it.Props("BodyFormat") = CInt(value)
+            If value = OlBodyFormat.olFormatHTML Then
+                If Not it.Props.ContainsKey("HTMLBody") Then it.Props("HTMLBody") = TextToHtml(b)
+            Else
+                it.Props.Remove("HTMLBody")
+                it.Props("Body") = b
+            End If
+            it.Dirty = True
+        End SyncLock
+    End Sub
+End Class
+
+Public Class PostItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Post
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("SenderName", 1, "S"c), New PropDef("SenderEmailAddress", 1, "S"c),
+        New PropDef("SentOn", 5, "D"c), New PropDef("ReceivedTime", 5, "D"c), New PropDef("ExpiryTime", 5, "D"c),
+        New PropDef("ConversationTopic", 1, "S"c),
+        New PropDef("HTMLBody", 1, "S"c), New PropDef("BodyFormat", 20, "I"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    Public Property SenderName As String
+        Get
+            Return CType(GetValue("SenderName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("SenderName", value)
+        End Set
+    End Property
+
+    Public Property SenderEmailAddress As String
+        Get
+            Return CType(GetValue("SenderEmailAddress"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("SenderEmailAddress", value)
+        End Set
+    End Property
+
+    Public Property SentOn As Date
+        Get
+            Return CType(GetValue("SentOn"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("SentOn", value)
+        End Set
+    End Property
+
+    Public Property ReceivedTime As Date
+        Get
+            Return CType(GetValue("ReceivedTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("ReceivedTime", value)
+        End Set
+    End Property
+
+    Public Property ExpiryTime As Date
+        Get
+            Return CType(GetValue("ExpiryTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("ExpiryTime", value)
+        End Set
+    End Property
+
+    Public Property ConversationTopic As String
+        Get
+            Return CType(GetValue("ConversationTopic"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("ConversationTopic", value)
+        End Set
+    End Property
+    Public Property HTMLBody As String
+        Get
+            Return GetHtml()
+        End Get
+        Set(ByVal value As String)
+            SetHtml(value)
+        End Set
+    End Property
+
+    Public Property BodyFormat As OlBodyFormat
+        Get
+            Return MailItem.BodyFormatOf(Me)
+        End Get
+        Set(ByVal value As OlBodyFormat)
+            MailItem.SetBodyFormat(Me, value)
+        End Set
+    End Property
+End Class
+
+Public Class ContactItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Contact
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("FullName", 1, "S"c),
+        New PropDef("FirstName", 1, "S"c), New PropDef("MiddleName", 1, "S"c), New PropDef("LastName", 1, "S"c),
+        New PropDef("Title", 1, "S"c), New PropDef("Suffix", 1, "S"c), New PropDef("NickName", 1, "S"c),
+        New PropDef("FileAs", 1, "S"c), New PropDef("CompanyName", 1, "S"c), New PropDef("Department", 1, "S"c),
+        New PropDef("JobTitle", 1, "S"c), New PropDef("OfficeLocation", 1, "S"c),
+        New PropDef("ManagerName", 1, "S"c), New PropDef("AssistantName", 1, "S"c),
+        New PropDef("Profession", 1, "S"c), New PropDef("Gender", 20, "I"c), New PropDef("Spouse", 1, "S"c),
+        New PropDef("Children", 1, "S"c), New PropDef("Email1Address", 1, "S"c),
+        New PropDef("Email1DisplayName", 1, "S"c), New PropDef("Email2Address", 1, "S"c),
+        New PropDef("Email3Address", 1, "S"c), New PropDef("IMAddress", 1, "S"c),
+        New PropDef("BusinessTelephoneNumber", 1, "S"c), New PropDef("HomeTelephoneNumber", 1, "S"c),
+        New PropDef("MobileTelephoneNumber", 1, "S"c), New PropDef("BusinessFaxNumber", 1, "S"c),
+        New PropDef("PagerNumber", 1, "S"c), New PropDef("BusinessAddress", 1, "S"c),
+        New PropDef("BusinessAddressStreet", 1, "S"c), New PropDef("BusinessAddressCity", 1, "S"c),
+        New PropDef("BusinessAddressState", 1, "S"c), New PropDef("BusinessAddressPostalCode", 1, "S"c),
+        New PropDef("BusinessAddressCountry", 1, "S"c), New PropDef("HomeAddress", 1, "S"c),
+        New PropDef("HomeAddressStreet", 1, "S"c), New PropDef("HomeAddressCity", 1, "S"c),
+        New PropDef("HomeAddressState", 1, "S"c), New PropDef("HomeAddressPostalCode", 1, "S"c),
+        New PropDef("HomeAddressCountry", 1, "S"c), New PropDef("SelectedMailingAddress", 20, "I"c),
+        New PropDef("WebPage", 1, "S"c), New PropDef("Birthday", 5, "D"c), New PropDef("Anniversary", 5, "D"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    ''' <summary>As set, else made from FirstName, MiddleName and LastName.</summary>
+    Public Property FullName As String
+        Get
+            Dim v As String = CStr(GetValue("FullName"))
+            If v <> "" Then Return v
+            Return Regex.Replace(FirstName & " " & MiddleName & " " & LastName, "\s+", " ").Trim()
+        End Get
+        Set(ByVal value As String)
+            SetValue("FullName", value)
+        End Set
+    End Property
+
+    ''' <summary>As set, else the FullName.</summary>
+    Public Overrides Property Subject As String
+        Get
+            Dim v As String = MyBase.Subject
+            If v <> "" Then Return v
+            Return FullName
+        End Get
+        Set(ByVal value As String)
+            MyBase.Subject = value
+        End Set
+    End Property
+
+    Public Property FirstName As String
+        Get
+            Return CType(GetValue("FirstName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("FirstName", value)
+        End Set
+    End Property
+
+    Public Property MiddleName As String
+        Get
+            Return CType(GetValue("MiddleName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("MiddleName", value)
+        End Set
+    End Property
+
+    Public Property LastName As String
+        Get
+            Return CType(GetValue("LastName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("LastName", value)
+        End Set
+    End Property
+
+    Public Property Title As String
+        Get
+            Return CType(GetValue("Title"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Title", value)
+        End Set
+    End Property
+
+    Public Property Suffix As String
+        Get
+            Return CType(GetValue("Suffix"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Suffix", value)
+        End Set
+    End Property
+
+    Public Property NickName As String
+        Get
+            Return CType(GetValue("NickName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("NickName", value)
+        End Set
+    End Property
+
+    Public Property FileAs As String
+        Get
+            Return CType(GetValue("FileAs"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("FileAs", value)
+        End Set
+    End Property
+
+    Public Property CompanyName As String
+        Get
+            Return CType(GetValue("CompanyName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("CompanyName", value)
+        End Set
+    End Property
+
+    Public Property Department As String
+        Get
+            Return CType(GetValue("Department"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Department", value)
+        End Set
+    End Property
+
+    Public Property JobTitle As String
+        Get
+            Return CType(GetValue("JobTitle"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("JobTitle", value)
+        End Set
+    End Property
+
+    Public Property OfficeLocation As String
+        Get
+            Return CType(GetValue("OfficeLocation"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("OfficeLocation", value)
+        End Set
+    End Property
+
+    Public Property ManagerName As String
+        Get
+            Return CType(GetValue("ManagerName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("ManagerName", value)
+        End Set
+    End Property
+
+    Public Property AssistantName As String
+        Get
+            Return CType(GetValue("AssistantName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("AssistantName", value)
+        End Set
+    End Property
+
+    Public Property Profession As String
+        Get
+            Return CType(GetValue("Profession"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Profession", value)
+        End Set
+    End Property
+
+    Public Property Gender As Integer
+        Get
+            Return CType(GetValue("Gender"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Gender", value)
+        End Set
+    End Property
+
+    Public Property Spouse As String
+        Get
+            Return CType(GetValue("Spouse"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Spouse", value)
+        End Set
+    End Property
+
+    Public Property Children As String
+        Get
+            Return CType(GetValue("Children"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Children", value)
+        End Set
+    End Property
+
+    Public Property Email1Address As String
+        Get
+            Return CType(GetValue("Email1Address"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Email1Address", value)
+        End Set
+    End Property
+
+    Public Property Email1DisplayName As String
+        Get
+            Return CType(GetValue("Email1DisplayName"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Email1DisplayName", value)
+        End Set
+    End Property
+
+    Public Property Email2Address As String
+        Get
+            Return CType(GetValue("Email2Address"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Email2Address", value)
+        End Set
+    End Property
+
+    Public Property Email3Address As String
+        Get
+            Return CType(GetValue("Email3Address"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Email3Address", value)
+        End Set
+    End Property
+
+    Public Property IMAddress As String
+        Get
+            Return CType(GetValue("IMAddress"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("IMAddress", value)
+        End Set
+    End Property
+
+    Public Property BusinessTelephoneNumber As String
+        Get
+            Return CType(GetValue("BusinessTelephoneNumber"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessTelephoneNumber", value)
+        End Set
+    End Property
+
+    Public Property HomeTelephoneNumber As String
+        Get
+            Return CType(GetValue("HomeTelephoneNumber"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeTelephoneNumber", value)
+        End Set
+    End Property
+
+    Public Property MobileTelephoneNumber As String
+        Get
+            Return CType(GetValue("MobileTelephoneNumber"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("MobileTelephoneNumber", value)
+        End Set
+    End Property
+
+    Public Property BusinessFaxNumber As String
+        Get
+            Return CType(GetValue("BusinessFaxNumber"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessFaxNumber", value)
+        End Set
+    End Property
+
+    Public Property PagerNumber As String
+        Get
+            Return CType(GetValue("PagerNumber"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("PagerNumber", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddress As String
+        Get
+            Return CType(GetValue("BusinessAddress"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddress", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddressStreet As String
+        Get
+            Return CType(GetValue("BusinessAddressStreet"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddressStreet", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddressCity As String
+        Get
+            Return CType(GetValue("BusinessAddressCity"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddressCity", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddressState As String
+        Get
+            Return CType(GetValue("BusinessAddressState"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddressState", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddressPostalCode As String
+        Get
+            Return CType(GetValue("BusinessAddressPostalCode"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddressPostalCode", value)
+        End Set
+    End Property
+
+    Public Property BusinessAddressCountry As String
+        Get
+            Return CType(GetValue("BusinessAddressCountry"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("BusinessAddressCountry", value)
+        End Set
+    End Property
+
+    Public Property HomeAddress As String
+        Get
+            Return CType(GetValue("HomeAddress"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddress", value)
+        End Set
+    End Property
+
+    Public Property HomeAddressStreet As String
+        Get
+            Return CType(GetValue("HomeAddressStreet"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddressStreet", value)
+        End Set
+    End Property
+
+    Public Property HomeAddressCity As String
+        Get
+            Return CType(GetValue("HomeAddressCity"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddressCity", value)
+        End Set
+    End Property
+
+    Public Property HomeAddressState As String
+        Get
+            Return CType(GetValue("HomeAddressState"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddressState", value)
+        End Set
+    End Property
+
+    Public Property HomeAddressPostalCode As String
+        Get
+            Return CType(GetValue("HomeAddressPostalCode"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddressPostalCode", value)
+        End Set
+    End Property
+
+    Public Property HomeAddressCountry As String
+        Get
+            Return CType(GetValue("HomeAddressCountry"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("HomeAddressCountry", value)
+        End Set
+    End Property
+
+    Public Property SelectedMailingAddress As Integer
+        Get
+            Return CType(GetValue("SelectedMailingAddress"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("SelectedMailingAddress", value)
+        End Set
+    End Property
+
+    Public Property WebPage As String
+        Get
+            Return CType(GetValue("WebPage"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("WebPage", value)
+        End Set
+    End Property
+
+    Public Property Birthday As Date
+        Get
+            Return CType(GetValue("Birthday"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("Birthday", value)
+        End Set
+    End Property
+
+    Public Property Anniversary As Date
+        Get
+            Return CType(GetValue("Anniversary"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("Anniversary", value)
+        End Set
+    End Property
+End Class
+
+Public Class AppointmentItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Appointment
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("Start", 5, "D"c), New PropDef("End", 5, "D"c), New PropDef("Location", 1, "S"c),
+        New PropDef("Duration", 7, "I"c), New PropDef("AllDayEvent", 6, "B"c), New PropDef("BusyStatus", 20, "I"c),
+        New PropDef("Organizer", 1, "S"c), New PropDef("RequiredAttendees", 1, "S"c),
+        New PropDef("OptionalAttendees", 1, "S"c), New PropDef("Resources", 1, "S"c),
+        New PropDef("ReminderSet", 6, "B"c), New PropDef("ReminderMinutesBeforeStart", 20, "I"c),
+        New PropDef("IsRecurring", 6, "B"c), New PropDef("MeetingStatus", 20, "I"c),
+        New PropDef("ResponseStatus", 20, "I"c), New PropDef("RecurrenceState", 20, "I"c),
+        New PropDef("Recipients", 0, "O"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    Public Property Start As Date
+        Get
+            Return CType(GetValue("Start"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("Start", value)
+        End Set
+    End Property
+
+    Public Property [End] As Date
+        Get
+            Return CType(GetValue("End"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("End", value)
+        End Set
+    End Property
+
+    Public Property Location As String
+        Get
+            Return CType(GetValue("Location"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Location", value)
+        End Set
+    End Property
+
+    Public Property Duration As Integer
+        Get
+            Return CType(GetValue("Duration"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Duration", value)
+        End Set
+    End Property
+
+    Public Property AllDayEvent As Boolean
+        Get
+            Return CType(GetValue("AllDayEvent"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("AllDayEvent", value)
+        End Set
+    End Property
+
+    Public Property BusyStatus As Integer
+        Get
+            Return CType(GetValue("BusyStatus"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("BusyStatus", value)
+        End Set
+    End Property
+
+    Public Property Organizer As String
+        Get
+            Return CType(GetValue("Organizer"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Organizer", value)
+        End Set
+    End Property
+
+    Public Property RequiredAttendees As String
+        Get
+            Return CType(GetValue("RequiredAttendees"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("RequiredAttendees", value)
+        End Set
+    End Property
+
+    Public Property OptionalAttendees As String
+        Get
+            Return CType(GetValue("OptionalAttendees"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("OptionalAttendees", value)
+        End Set
+    End Property
+
+    Public Property Resources As String
+        Get
+            Return CType(GetValue("Resources"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Resources", value)
+        End Set
+    End Property
+
+    Public Property ReminderSet As Boolean
+        Get
+            Return CType(GetValue("ReminderSet"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("ReminderSet", value)
+        End Set
+    End Property
+
+    Public Property ReminderMinutesBeforeStart As Integer
+        Get
+            Return CType(GetValue("ReminderMinutesBeforeStart"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("ReminderMinutesBeforeStart", value)
+        End Set
+    End Property
+
+    Public Property IsRecurring As Boolean
+        Get
+            Return CType(GetValue("IsRecurring"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("IsRecurring", value)
+        End Set
+    End Property
+
+    Public Property MeetingStatus As Integer
+        Get
+            Return CType(GetValue("MeetingStatus"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("MeetingStatus", value)
+        End Set
+    End Property
+
+    Public Property ResponseStatus As Integer
+        Get
+            Return CType(GetValue("ResponseStatus"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("ResponseStatus", value)
+        End Set
+    End Property
+
+    Public Property RecurrenceState As Integer
+        Get
+            Return CType(GetValue("RecurrenceState"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("RecurrenceState", value)
+        End Set
+    End Property
+    ''' <summary>Read from RequiredAttendees, OptionalAttendees and Resources.</summary>
+    Public ReadOnly Property Recipients As Recipients
+        Get
+            Return New Recipients(Store, RequiredAttendees, OptionalAttendees, Resources)
+        End Get
+    End Property
+End Class
+
+Public Class TaskItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Task
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("StartDate", 5, "D"c), New PropDef("DueDate", 5, "D"c), New PropDef("DateCompleted", 5, "D"c),
+        New PropDef("Status", 20, "I"c), New PropDef("PercentComplete", 12, "I"c), New PropDef("Complete", 6, "B"c),
+        New PropDef("Owner", 1, "S"c), New PropDef("Ownership", 20, "I"c), New PropDef("DelegationState", 20, "I"c),
+        New PropDef("Role", 1, "S"c), New PropDef("TotalWork", 7, "I"c), New PropDef("ActualWork", 7, "I"c),
+        New PropDef("ReminderSet", 6, "B"c), New PropDef("ReminderTime", 5, "D"c),
+        New PropDef("Recipients", 0, "O"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    Public Property StartDate As Date
+        Get
+            Return CType(GetValue("StartDate"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("StartDate", value)
+        End Set
+    End Property
+
+    Public Property DueDate As Date
+        Get
+            Return CType(GetValue("DueDate"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("DueDate", value)
+        End Set
+    End Property
+
+    Public Property DateCompleted As Date
+        Get
+            Return CType(GetValue("DateCompleted"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("DateCompleted", value)
+        End Set
+    End Property
+
+    Public Property Status As Integer
+        Get
+            Return CType(GetValue("Status"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Status", value)
+        End Set
+    End Property
+
+    Public Property PercentComplete As Integer
+        Get
+            Return CType(GetValue("PercentComplete"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("PercentComplete", value)
+        End Set
+    End Property
+
+    Public Property Complete As Boolean
+        Get
+            Return CType(GetValue("Complete"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("Complete", value)
+        End Set
+    End Property
+
+    Public Property Owner As String
+        Get
+            Return CType(GetValue("Owner"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Owner", value)
+        End Set
+    End Property
+
+    Public Property Ownership As Integer
+        Get
+            Return CType(GetValue("Ownership"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Ownership", value)
+        End Set
+    End Property
+
+    Public Property DelegationState As Integer
+        Get
+            Return CType(GetValue("DelegationState"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("DelegationState", value)
+        End Set
+    End Property
+
+    Public Property Role As String
+        Get
+            Return CType(GetValue("Role"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Role", value)
+        End Set
+    End Property
+
+    Public Property TotalWork As Integer
+        Get
+            Return CType(GetValue("TotalWork"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("TotalWork", value)
+        End Set
+    End Property
+
+    Public Property ActualWork As Integer
+        Get
+            Return CType(GetValue("ActualWork"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("ActualWork", value)
+        End Set
+    End Property
+
+    Public Property ReminderSet As Boolean
+        Get
+            Return CType(GetValue("ReminderSet"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            SetValue("ReminderSet", value)
+        End Set
+    End Property
+
+    Public Property ReminderTime As Date
+        Get
+            Return CType(GetValue("ReminderTime"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("ReminderTime", value)
+        End Set
+    End Property
+    ''' <summary>Always empty here (no assigned tasks).</summary>
+    Public ReadOnly Property Recipients As Recipients
+        Get
+            Return New Recipients(Store)
+        End Get
+    End Property
+End Class
+
+Public Class JournalItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Journal
+        End Get
+    End Property
+
+    Private Shared ReadOnly MyDefs As PropDef() = {
+        New PropDef("Type", 1, "S"c), New PropDef("Start", 5, "D"c), New PropDef("End", 5, "D"c),
+        New PropDef("Duration", 7, "I"c), New PropDef("ContactNames", 1, "S"c),
+        New PropDef("Recipients", 0, "O"c)}
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return MyDefs
+        End Get
+    End Property
+
+    Public Property [Type] As String
+        Get
+            Return CType(GetValue("Type"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("Type", value)
+        End Set
+    End Property
+
+    Public Property Start As Date
+        Get
+            Return CType(GetValue("Start"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("Start", value)
+        End Set
+    End Property
+
+    Public Property [End] As Date
+        Get
+            Return CType(GetValue("End"), Date)
+        End Get
+        Set(ByVal value As Date)
+            SetValue("End", value)
+        End Set
+    End Property
+
+    Public Property Duration As Integer
+        Get
+            Return CType(GetValue("Duration"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            SetValue("Duration", value)
+        End Set
+    End Property
+
+    Public Property ContactNames As String
+        Get
+            Return CType(GetValue("ContactNames"), String)
+        End Get
+        Set(ByVal value As String)
+            SetValue("ContactNames", value)
+        End Set
+    End Property
+    ''' <summary>Read from ContactNames.</summary>
+    Public ReadOnly Property Recipients As Recipients
+        Get
+            Return New Recipients(Store, ContactNames)
+        End Get
+    End Property
+End Class
+
+Public Class NoteItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Note
+        End Get
+    End Property
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return New PropDef() {}
+        End Get
+    End Property
+
+    ''' <summary>As in Outlook: the first line of the body.</summary>
+    Public Overrides Property Subject As String
+        Get
+            Dim b As String = Body
+            Dim i As Integer = b.IndexOfAny(New Char() {ChrW(13), ChrW(10)})
+            Return If(i < 0, b, b.Substring(0, i))
+        End Get
+        Set(ByVal value As String)
+            Throw New COMException("The subject of a note is the first line of its body.")
+        End Set
+    End Property
+End Class
+
+Public Class ReportItem
+    Inherits OutlookItem
+
+    Friend Overrides ReadOnly Property Kind As ItemKind
+        Get
+            Return ItemKind.Report
+        End Get
+    End Property
+
+    Friend Overrides ReadOnly Property Defs As PropDef()
+        Get
+            Return New PropDef() {}
+        End Get
+    End Property
+End Class
