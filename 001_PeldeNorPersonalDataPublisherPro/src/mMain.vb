@@ -93,7 +93,7 @@ ShowFolderLevelConfigurationMapping:
                     ' the mapping dialog to fill.
                     If mVariables.SelectedKey <> "NEW" Then
                         objCommonSelectedConfigureList = mAddin.objRegistrySettings.GetConfigureListFromKey(mVariables.SelectedKey)
-
+                        mVariables.objSelectedConfigureList = objCommonSelectedConfigureList
                     End If
                     objCommonSelectedConfigureList.blnFolderSpecific = True
                     mVariables.fChooseList = New fChooseSharePointList
