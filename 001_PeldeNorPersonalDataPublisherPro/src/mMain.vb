@@ -242,9 +242,9 @@ ShowCommonLevelConfigurationMapping:
                         ' intDeleteOutlookItem decides between deleting the Outlook item and only
                         ' removing its SharePoint tags, link and flag.
                         If mAddin.objRegistrySettings.intDeleteOutlookItem <> 0 Then
-                            Call subDeleteOutlookItem(strAryItemEntryIDs, mVariables.RootFolderStoreID)
+                            Call subDeleteOutlookItem(varIDsAry(0), mVariables.RootFolderStoreID)
                         Else
-                            Call subEmptyPublishedTagsFromOutlookItem(strAryItemEntryIDs, mVariables.RootFolderStoreID)
+                            Call subEmptyPublishedTagsFromOutlookItem(varIDsAry(0), mVariables.RootFolderStoreID)
                         End If
                         ' Status code: "3000" is prefixed to the item ID and the result converted
                         ' to Long, so ID 42 gives 300042. Publishing uses 1000 and updating uses
@@ -434,13 +434,12 @@ PROC_ERR:
     End Sub
 
     ''' <summary>
-    ''' Closes the item, discarding unsaved inspector changes, then deletes it. The variable is
-    ''' typed MailItem, so an item of another type fails the cast, stays Nothing and is not deleted.
+    ''' Closes the item, discarding unsaved inspector changes, then deletes it.
     ''' </summary>
     Private Sub subDeleteOutlookItem(ByVal EntryID As String, ByVal StoreID As String)
         On Error GoTo PROC_ERR
 
-        Dim objOutlookItem As Outlook.MailItem
+        Dim objOutlookItem As Object
         If mOutlookCode.ounCurrNameSpace Is Nothing Then
             Call mOutlookCode.subGetRootCurrent(Outlook.OlDefaultFolders.olFolderCalendar)
         End If
@@ -787,9 +786,9 @@ PROC_ERR:
                         Else
                             objMail.Send()
                         End If
+                    Else
+                        objMail.Send()
                     End If
-                Else
-                    objMail.Send()
                 End If
                 ' DeliverNow and the Send/Receive click push the mail out at once instead of
                 ' waiting for the next scheduled send.

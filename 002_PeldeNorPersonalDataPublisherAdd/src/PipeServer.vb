@@ -33,23 +33,19 @@ Public Class PipeServer
 
         Try
             ' One instance, inbound only: a second client cannot connect until the current one
-            ' disconnects.
-            serverStream = New NamedPipeServerStream(pipeName, PipeDirection.In, 1, PipeTransmissionMode.Message, PipeOptions.Asynchronous)
+            ' disconnects. Byte mode, as Mono has no message mode: each client writes one message
+            ' and closes, so a message ends where its connection's data ends.
+            serverStream = New NamedPipeServerStream(pipeName, PipeDirection.In, 1, PipeTransmissionMode.Byte, PipeOptions.Asynchronous)
             While (True)
                 serverStream.WaitForConnection()
 
-                '// Loop reading from pipe until pipe is broken  
-                '//      NOTE: Since message pipes preserve message boundaries,
-                '//            we are re-assembling the message here
+                '// Loop reading from pipe until pipe is broken
                 Do
 
                     '// Reinitialize the StringBuilder to empty
                     strBuff.Length = 0
 
-                    '// Loop reading from stream until message is complete
-                    '//     NOTE: Since message pipes preserve message boundaries
-                    '//           we use IsMessageComplete property to re-assemble
-                    '//           entire message 
+                    '// Loop reading from stream until the client closes its end
                     Do
                         ' A zero-byte read means the client closed its end, which ends both the
                         ' message loop and the connection loop.
@@ -69,17 +65,17 @@ Public Class PipeServer
                              False)
                             strBuff.Append(chars, 0, numChars)
                         End If
-                    Loop Until (numBytes = 0 Or serverStream.IsMessageComplete)
+                    Loop Until (numBytes = 0)
 
                     '// Reset decoder since message is complete
                     charDecoder.Reset()
 
-                    '// Pass the message on, but only if we were connected and 
-                    '// received some bytes
-                    If numBytes > 0 Then
+                    '// Pass the message on, without the line break the client ends it
+                    '// with, but only if we received some bytes
+                    If strBuff.Length > 0 Then
                         ' Invoke blocks until the UI thread has handled the message, so messages
                         ' are processed one at a time in arrival order.
-                        owner.Invoke(doSetTextBox, New Object() {strBuff.ToString})
+                        owner.Invoke(doSetTextBox, New Object() {strBuff.ToString.TrimEnd(ControlChars.Cr, ControlChars.Lf)})
                     End If
 
                 Loop Until (numBytes = 0)

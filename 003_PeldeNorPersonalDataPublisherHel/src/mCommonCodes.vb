@@ -734,7 +734,7 @@ ErrorHandler:
     ''' When the item's folder is itself "Published Items", nothing is done, so items never end up
     ''' in nested "Published Items" folders.
     ''' </summary>
-    Private Sub CopyMoveProcessedItemToSubfolder(ByRef oufFolder As Outlook.MAPIFolder, ByRef ouiItem As Outlook.MailItem, ByVal blnMove As Boolean)
+    Private Sub CopyMoveProcessedItemToSubfolder(ByRef oufFolder As Outlook.MAPIFolder, ByRef ouiItem As Object, ByVal blnMove As Boolean)
         'Purpose : Finds a subfolder names Published Items and moves all the objects to it
         On Error GoTo ErrorHandler
         Dim oufFolderSubfolder As Outlook.MAPIFolder = Nothing

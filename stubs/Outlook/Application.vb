@@ -46,6 +46,12 @@ Public Class _Application
         End Get
     End Property
 
+    ''' <summary>The window in front: the inspector opened last, unless the explorer was used since.</summary>
+    Public Function ActiveWindow() As Object
+        If Store.InspectorInFront AndAlso Store.Inspectors.Active IsNot Nothing Then Return Store.Inspectors.Active
+        Return Store.Explorer
+    End Function
+
     ''' <summary>A new, unsaved item; Save puts it into the default folder of its type (mail: Drafts).</summary>
     Public Function CreateItem(ByVal ItemType As OlItemType) As Object
         If ItemType = OlItemType.olDistributionListItem Then Throw New COMException("Distribution lists are not supported by this stand-in.")
@@ -165,6 +171,7 @@ Public Class Explorer
             If value Is Nothing Then Throw New ArgumentNullException("value")
             If value.EntryIdValue = Store.CurrentFolderId Then Return
             Store.Change(Sub(p) Store.CurrentFolderId = value.EntryIdValue)
+            Store.InspectorInFront = False
             selected.Clear()
             RaiseEvent FolderSwitch()
             RaiseEvent SelectionChange()
@@ -189,7 +196,13 @@ Public Class Explorer
         End Get
     End Property
 
+    ''' <summary>Brings the explorer in front of the inspectors.</summary>
+    Public Sub Activate()
+        Store.InspectorInFront = False
+    End Sub
+
     Public Sub AddToSelection(ByVal Item As Object)
+        Store.InspectorInFront = False
         If Not selected.Contains(Item) Then selected.Add(Item)
         RaiseEvent SelectionChange()
     End Sub
@@ -200,6 +213,7 @@ Public Class Explorer
     End Sub
 
     Public Sub ClearSelection()
+        Store.InspectorInFront = False
         selected.Clear()
         RaiseEvent SelectionChange()
     End Sub
@@ -286,6 +300,7 @@ Public Class Inspectors
     End Property
 
     Friend Sub Show(ByVal it As OutlookItem)
+        store.InspectorInFront = True
         Dim ins As Inspector = open.FirstOrDefault(Function(x) x.CurrentItem Is it)
         If ins IsNot Nothing Then
             open.Remove(ins)

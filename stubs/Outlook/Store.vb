@@ -61,6 +61,8 @@ Friend NotInheritable Class Store
     Friend ReadOnly [NameSpace] As [NameSpace]
     Friend ReadOnly Explorer As Explorer
     Friend ReadOnly Inspectors As Inspectors
+    ''' <summary>True while the inspector opened last is in front of the explorer.</summary>
+    Friend InspectorInFront As Boolean
 
     Private stamp As String = ""
     Private context As SynchronizationContext
