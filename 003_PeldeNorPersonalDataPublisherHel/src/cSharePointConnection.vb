@@ -295,7 +295,7 @@ L1:
 430:        fLogin.lblConnectingTo.Text = "Connecting to " & TrimServerDisplayName(ServerPath)
 
 440:        If UserName <> "" Then
-450:            fLogin.lblwarning.Text = ""
+450:            fLogin.lblwarning.Text = "Invalid Username or Password"
 460:        Else
 470:            fLogin.lblwarning.Text = ""
 480:        End If
@@ -527,7 +527,7 @@ L1:
 470:        fLogin.lblConnectingTo.Text = "Connecting to " & TrimServerDisplayName(ServerPath)
 
 480:        If UserName <> "" Then
-490:            fLogin.lblwarning.Text = ""
+490:            fLogin.lblwarning.Text = "Invalid Username or Password"
 500:        Else
 510:            fLogin.lblwarning.Text = ""
 520:        End If
@@ -682,7 +682,7 @@ L1:
 590:            If blnNotEnoughCredential Then
 600:                fLogin.lblwarning.Text = "Not enough permission level!" & vbNewLine & "You need at least 'Contribute' permission level over the SharePoint site."
 610:            Else
-620:                fLogin.lblwarning.Text = ""
+620:                fLogin.lblwarning.Text = "Invalid Username or Password"
 630:            End If
 640:        Else
 650:            If blnNotEnoughCredential Then

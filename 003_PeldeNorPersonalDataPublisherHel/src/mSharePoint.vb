@@ -504,7 +504,7 @@ L0:
 330:                    strErrorCode = objResponseNode.FirstChild.ChildNodes(0).InnerText
 340:                    If strErrorCode = "0x00000000" Then
 350:                        blnReturn = True
-360:                    ElseIf strErrorCode = "0xX" Then
+360:                    ElseIf strErrorCode = "0x81020016" Then
 370:                        blnReturn = True
 380:                    Else
 390:                        blnReturn = False
