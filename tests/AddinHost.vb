@@ -10,6 +10,7 @@ Public Class AddinHost
     Implements IDisposable
 
     Public Addin As AddinModule
+    Public Watch As DialogWatch
     Public App As Outlook.Application
     Private frmUi As Form
     Private ReadOnly objReady As New Threading.ManualResetEvent(False)
@@ -21,6 +22,7 @@ Public Class AddinHost
         objThread.Start()
         objReady.WaitOne()
         Run(Sub()
+                Watch = New DialogWatch
                 App = NewOutlookStore()
                 Addin = New AddinModule()
                 Addin.HostApplication = App
@@ -55,6 +57,15 @@ Public Class AddinHost
             Threading.Thread.Sleep(200)
         Loop
         Return False
+    End Function
+
+    ''' <summary>
+    ''' The text of the tray balloons on screen (Mono draws a balloon as a form that keeps its text
+    ''' in a private field).
+    ''' </summary>
+    Public Function Balloons() As List(Of String)
+        Return Run(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "BalloonWindow").Select( _
+            Function(f) CStr(f.GetType().GetField("text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))).ToList())
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

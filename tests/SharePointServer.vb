@@ -16,7 +16,7 @@ Public Class SharePointServer
         objProbe.Stop()
         DataFile = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & "-sp.xml")
         IO.File.Copy(IO.Path.Combine(RepoRoot, "stubs", "SharePoint", "example-data.xml"), DataFile)
-        Dim strArgs As String = """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SharePoint.exe") & """ " & Port & " """ & DataFile & """"
+        Dim strArgs As String = """" & IO.Path.Combine(TestsFolder, "SharePoint.exe") & """ " & Port & " """ & DataFile & """"
         If strVersionInfo IsNot Nothing Then
             Dim strVersionFile As String = DataFile & ".version.txt"
             IO.File.WriteAllText(strVersionFile, strVersionInfo)

@@ -5,7 +5,8 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 ''' example data, and a watch that closes the project's modal dialogs and records what they said.
 ''' </summary>
 Public Module TestSupport
-    Public ReadOnly RepoRoot As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    Public ReadOnly TestsFolder As String = IO.Path.GetDirectoryName(GetType(TestSupport).Assembly.Location)
+    Public ReadOnly RepoRoot As String = IO.Path.GetFullPath(IO.Path.Combine(TestsFolder, "..", "..", "..", ".."))
 
     ''' <summary>
     ''' Points the Outlook stand-in at a new copy of the example store and opens it as the process

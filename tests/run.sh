@@ -10,4 +10,4 @@ work=$(mktemp -d)
 trap 'rm -rf "$work"' EXIT
 mkdir -p "$work/home" "$work/tmp"
 export MONO_IOMAP=all HOME="$work/home" TMPDIR="$work/tmp" OUTLOOK_STORE="$work/home/store.xml"
-xvfb-run -a mono "$runner" "bin/$config/net48/PeldeNor.PersonalDataPublisher.Tests.dll" -parallel none -noshadow "$@"
+xvfb-run -a mono "$runner" "bin/$config/net48/PeldeNor.PersonalDataPublisher.Tests.dll" -parallel none -noshadow -noappdomain "$@"

@@ -991,7 +991,7 @@ L0:
             End If
 
             ' The progress dialog is hidden here, although it was shown elsewhere.
-            fProgressDialog.Hide()
+            If fProgressDialog IsNot Nothing Then fProgressDialog.Hide()
 
         End If
 

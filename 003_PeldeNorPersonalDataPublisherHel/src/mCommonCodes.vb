@@ -754,11 +754,11 @@ ErrorHandler:
                 oufFolderSubfolder = oufFolder.Folders.Add(PUBLISHED_SUB_FOLDER)
             End If
             If Not oufFolderSubfolder Is Nothing Then
-                If blnMove Then ' will move the Outlook mail Item
+                If blnMove Then ' will move the Outlook Item
                     On Error Resume Next
                     ouiItem.Move(oufFolderSubfolder)
                     Err.Clear()
-                Else 'will copy the Outlook Mail Item
+                Else 'will copy the Outlook Item
                     Dim objItem As Object
                     objItem = Nothing
                     On Error Resume Next

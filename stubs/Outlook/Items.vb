@@ -679,9 +679,10 @@ Public Class MailItem
         End Get
     End Property
 
-    ''' <summary>Sends the mail: it goes to Sent Items with its recipients (To/CC/BCC must not all be empty).</summary>
+    ''' <summary>Sends the mail: it goes to Sent Items with its recipients (To/CC/BCC must not all be empty). A sent mail is not sent again.</summary>
     Public Sub Send()
         If Trim([To] & CC & BCC) = "" Then Throw New COMException("Outlook does not recognize one or more names.")
+        If Props.ContainsKey("SentOn") Then Throw New COMException("The item has been moved or deleted.")
         Store.Change(Sub(p)
                          Dim now As DateTime = DateTime.Now
                          Props("SentOn") = now.AddTicks(-(now.Ticks Mod TimeSpan.TicksPerSecond))
