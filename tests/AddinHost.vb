@@ -1,79 +1,60 @@
-Imports Outlook = Microsoft.Office.Interop.Outlook
-Imports PeldeNor.PersonalDataPublisherAddin
-
 ''' <summary>
-''' Loads the add-in once for the add-in tests, as the Outlook stand-in does: on its own UI thread
-''' with a message loop, the Outlook application as host, and the three start-up events. Tests run
-''' their steps on that thread through Run.
+''' Runs the add-in as a user does: stubs/OutlookHost (the Outlook stand-in that loads the add-in)
+''' as its own process over a copy of the example store, driven by typed lines. Each command's
+''' output ends with the line ">"; the windows and tray balloons that the add-in shows are printed
+''' as they open, and every line is kept in Output.
 ''' </summary>
 Public Class AddinHost
     Implements IDisposable
 
-    Public Addin As AddinModule
-    Public Watch As DialogWatch
-    Public App As Outlook.Application
-    Private frmUi As Form
-    Private ReadOnly objReady As New Threading.ManualResetEvent(False)
+    Public ReadOnly Output As New List(Of String)
+    Public ReadOnly StoreFile As String
+    Private ReadOnly objProcess As Process
 
     Public Sub New()
-        Dim objThread As New Threading.Thread(AddressOf UiThread)
-        objThread.SetApartmentState(Threading.ApartmentState.STA)
-        objThread.IsBackground = True
-        objThread.Start()
-        objReady.WaitOne()
-        Run(Sub()
-                Watch = New DialogWatch
-                App = NewOutlookStore()
-                Addin = New AddinModule()
-                Addin.HostApplication = App
-                Addin.RaiseAddinInitialize()
-                Addin.RaiseOnRibbonBeforeCreate("Microsoft.Outlook.Explorer")
-                Addin.RaiseAddinStartupComplete()
-            End Sub)
+        StoreFile = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & "-host.xml")
+        IO.File.Copy(IO.Path.Combine(RepoRoot, "stubs", "Outlook", "example-store.xml"), StoreFile)
+        Dim objStart As New ProcessStartInfo("mono", """" & IO.Path.Combine(TestsFolder, "OutlookHost.exe") & """") With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
+        objStart.EnvironmentVariables("OUTLOOK_STORE") = StoreFile
+        objProcess = Process.Start(objStart)
+        ReadToPrompt()
     End Sub
 
-    Private Sub UiThread()
-        frmUi = New Form
-        Dim h = frmUi.Handle
-        objReady.Set()
-        Application.Run()
-    End Sub
+    ''' <summary>
+    ''' Types one line and returns what the host printed for it.
+    ''' </summary>
+    Public Function Send(ByVal strLine As String) As List(Of String)
+        objProcess.StandardInput.WriteLine(strLine)
+        Return ReadToPrompt()
+    End Function
 
-    Public Sub Run(ByVal fnStep As Action)
-        frmUi.Invoke(fnStep)
-    End Sub
-
-    Public Function Run(Of T)(ByVal fnStep As Func(Of T)) As T
-        Return CType(frmUi.Invoke(fnStep), T)
+    Private Function ReadToPrompt() As List(Of String)
+        Dim objLines As New List(Of String)
+        Do
+            Dim strLine As String = objProcess.StandardOutput.ReadLine()
+            If strLine Is Nothing OrElse strLine = ">" Then Exit Do
+            objLines.Add(strLine)
+        Loop
+        Output.AddRange(objLines)
+        Return objLines
     End Function
 
     ''' <summary>
-    ''' Lets the add-in's UI thread run (timers, pipe messages) until the condition holds.
+    ''' Lets the host run until a line containing the text has been printed.
     ''' </summary>
-    Public Function WaitFor(ByVal fnCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 20) As Boolean
-        Dim dtEnd As Date = Now.AddSeconds(intSeconds)
-        Do Until Now > dtEnd
-            If Run(fnCondition) Then Return True
-            Threading.Thread.Sleep(200)
-        Loop
+    Public Function WaitFor(ByVal strText As String, Optional ByVal intSeconds As Integer = 30) As Boolean
+        For i As Integer = 0 To intSeconds
+            If Output.Exists(Function(s) s.Contains(strText)) Then Return True
+            Send("wait 1")
+        Next
         Return False
     End Function
 
-    ''' <summary>
-    ''' The text of the tray balloons on screen (Mono draws a balloon as a form that keeps its text
-    ''' in a private field).
-    ''' </summary>
-    Public Function Balloons() As List(Of String)
-        Return Run(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "BalloonWindow").Select( _
-            Function(f) CStr(f.GetType().GetField("text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))).ToList())
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run(Sub() Application.ExitThread())
+        If Not objProcess.HasExited Then
+            objProcess.StandardInput.WriteLine("quit")
+            If Not objProcess.WaitForExit(10000) Then objProcess.Kill()
+        End If
     End Sub
-End Class
-
-<CollectionDefinition("Addin")>
-Public Class AddinCollection
-    Implements ICollectionFixture(Of AddinHost)
 End Class

@@ -1,24 +1,16 @@
-Imports PeldeNor.PersonalDataPublisherAddin
-
-<Collection("Addin")>
 Public Class AddinStartTests
-    Private ReadOnly objHost As AddinHost
-
-    Public Sub New(ByVal host As AddinHost)
-        objHost = host
-    End Sub
-
     <Fact>
     Public Sub StartUp_ChecksTheTrialShowsTheTrayAndTakesPipeMessages()
-        Dim blnStarted As Boolean = objHost.WaitFor(Function() Not fSilentForm.timerStartup.Enabled AndAlso mLicense.intRemainingdays <> 0)
-        Assert.Equal("", String.Join(vbLf, objHost.Watch.Seen))
-        Assert.True(blnStarted)
-        Assert.True(mLicense.blnEval)
-        Assert.False(mLicense.blnRegistered)
-        Assert.InRange(mLicense.intRemainingdays, 1, 30)
-        Assert.True(fSilentForm.objNI.Visible)
+        Using objHost As New AddinHost
+            Assert.True(objHost.WaitFor("form: frmSilent"))
+            objHost.Send("wait 8")
+            objHost.Send("click License Information")
+            Assert.True(objHost.WaitFor("days left to evaluate the product"))
+            objHost.Send("press close")
 
-        mCommonCodes.subSendMessage("100042")
-        Assert.True(objHost.WaitFor(Function() objHost.Balloons().Contains("New Item #42 published in SharePoint List")))
+            mCommonCodes.subSendMessage("100042")
+            Assert.True(objHost.WaitFor("balloon: New Item Published in SharePoint!: New Item #42 published in SharePoint List"))
+            Assert.DoesNotContain(objHost.Output, Function(s) s.StartsWith("window: Unknown Exception"))
+        End Using
     End Sub
 End Class

@@ -365,7 +365,7 @@ PROC_ERR:
     End Sub
 
     Public Sub OpenHelpFile()
-        ExecuteShell(GetAppFolderPath() & HELPCHM)
+        ExecuteShell(Replace(GetAppFolderPath() & HELPCHM, "\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Public Sub OpenVideoTour()

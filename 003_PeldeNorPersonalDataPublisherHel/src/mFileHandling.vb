@@ -203,7 +203,7 @@ L0:   subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "FileModule.GetA
     Public Sub subExecute(ByVal strApp As String, ByVal strCommand As String)
 10:     On Error GoTo L0
         Dim strFolderPath As String = GetAppFolderPath()
-20:     System.Diagnostics.Process.Start(mCommonCodes.fncClearEndSlash(strFolderPath) & "\" & strApp & ".exe", strCommand)
+20:     System.Diagnostics.Process.Start(Replace(mCommonCodes.fncClearEndSlash(strFolderPath) & "\" & strApp & ".exe", "\", IO.Path.DirectorySeparatorChar), strCommand)
 30:     Exit Sub
 L0:
 40:     subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "FileModule.subExecute")
@@ -222,12 +222,12 @@ L0:
     End Function
 
     ''' <summary>
-    ''' Starts the file or URL with the program Windows associates with it. Failures are ignored
-    ''' without notice.
+    ''' Starts the file or URL with the program the desktop associates with it (xdg-open where the
+    ''' runtime has no shell of its own). Failures are ignored without notice.
     ''' </summary>
     Public Sub ExecuteShell(ByVal strFileorURL As String)
 10:       On Error Resume Next
-20:       System.Diagnostics.Process.Start(strFileorURL)
+20:       If IO.Path.DirectorySeparatorChar = "/"c Then System.Diagnostics.Process.Start("xdg-open",  & strFileorURL & ) Else System.Diagnostics.Process.Start(strFileorURL)
 30:       Err.Clear()
     End Sub
     Public Function GetAppFolderPath() As String
