@@ -134,7 +134,7 @@ Partial Public Class AddinModule
         intIndex = ct + count
 
         If intIndex > 0 Then
-            dbPopup.Visible = True
+            dbPopup.Visible = blnEval
         Else
             dbPopup.Visible = False
         End If
@@ -328,11 +328,11 @@ L0:
 
         Dim buCall As ADXCommandBarButton = sender
 
-        ' InStr returns a 1-based position or 0, so any Id containing "cmdDefinedView" loads a
+        ' InStr returns a 1-based position or 0, so any ControlTag containing "cmdDefinedView" loads a
         ' SharePoint view.
-        If InStr(buCall.Id, "cmdDefinedView") > 0 Then
+        If InStr(buCall.ControlTag, "cmdDefinedView") > 0 Then
             ' SharePoint Defined View
-            mViews.LoadView(oua.ActiveExplorer.CurrentFolder, buCall.Tag)
+            mViews.LoadView(oua.ActiveExplorer.CurrentFolder, buCall.Caption)
         Else
             ' Outlook Standard view
             oua.ActiveExplorer.CurrentView = buCall.Tag
@@ -341,7 +341,7 @@ L0:
 
         ' SelectedViewID is set before the Invalidate calls, so anything they refresh sees the
         ' new view.
-        SelectedViewID = buCall.Tag
+        SelectedViewID = buCall.Caption
 
         ' Invalidate Views Items
         dnViewsM.Invalidate()
@@ -352,6 +352,7 @@ L0:
         dnViewsCC.Invalidate()
         dnViewsK.Invalidate()
         dnViewsT.Invalidate()
+        dnViewsJ.Invalidate()
 
         Exit Sub
 

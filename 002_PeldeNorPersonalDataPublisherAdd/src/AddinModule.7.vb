@@ -439,7 +439,7 @@ ErrorHandler:
   ''' The same list fill, called from dnPublishToCC.
   ''' </summary>
   Private Sub dnPublishToCC_OnCreate(ByVal sender As Object, ByVal e As AddinExpress.MSO.ADXRibbonCreateMenuEventArgs) Handles dnPublishToCC.OnCreate
-    ListAllSPSitesInDropDownRibbon(e, "cmdRibbonButtonSPListETPSCC", dnPublishToAT, True)
+    ListAllSPSitesInDropDownRibbon(e, "cmdRibbonButtonSPListETPSCC", dnPublishToCC, True)
   End Sub
 
   ''' <summary>

@@ -256,7 +256,7 @@ ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Hand
     End Sub
 
     Private Sub dnViewsCC_OnCreate(ByVal sender As Object, ByVal e As AddinExpress.MSO.ADXRibbonCreateMenuEventArgs) Handles dnViewsCC.OnCreate
-        ListAllViewsInDropDownRibbon(e, "cmdRibbonButtonViewsETPSAT", "AT")
+        ListAllViewsInDropDownRibbon(e, "cmdRibbonButtonViewsETPSCC", "CC")
     End Sub
 
     Private Sub dnViewsK_OnCreate(ByVal sender As Object, ByVal e As AddinExpress.MSO.ADXRibbonCreateMenuEventArgs) Handles dnViewsK.OnCreate
@@ -462,15 +462,15 @@ Err_Handler:
         ' error here, for example a Nothing folder, because the result is then never assigned.
         Select Case oufFolder.DefaultItemType
             Case Outlook.OlItemType.olMailItem, Outlook.OlItemType.olPostItem
-                dnMen = dnPublishToM
+                dnMen = dnViewsM
             Case Outlook.OlItemType.olAppointmentItem
-                dnMen = dnPublishToA
+                dnMen = dnViewsA
             Case Outlook.OlItemType.olTaskItem
-                dnMen = dnPublishToT
+                dnMen = dnViewsT
             Case Outlook.OlItemType.olJournalItem
-                dnMen = dnPublishToJ
+                dnMen = dnViewsJ
             Case Outlook.OlItemType.olContactItem
-                dnMen = dnPublishToK
+                dnMen = dnViewsK
             Case Else
                 'not supported at present
                 dnMen = Nothing

@@ -42,7 +42,7 @@ Partial Public Class AddinModule
     End Sub
 
     Private Sub dnPublishToFolderCC_OnCreate(ByVal sender As Object, ByVal e As AddinExpress.MSO.ADXRibbonCreateMenuEventArgs) Handles dnPublishToFolderCC.OnCreate
-        Me.ListAllSPSitesInDropDownRibbon_Folder(e, "cmdRibbonButtonSPListETPSCCFolder", Me.dnPublishToFolderAT)
+        Me.ListAllSPSitesInDropDownRibbon_Folder(e, "cmdRibbonButtonSPListETPSCCFolder", Me.dnPublishToFolderCC)
     End Sub
 
     Private Sub dnPublishToFolderK_OnCreate(ByVal sender As Object, ByVal e As AddinExpress.MSO.ADXRibbonCreateMenuEventArgs) Handles dnPublishToFolderK.OnCreate

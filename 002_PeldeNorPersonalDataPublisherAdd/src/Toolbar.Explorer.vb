@@ -362,7 +362,7 @@ ErrorHandler:
         'if configured lists found,then make the menu visible
 1170:   intRecordCount = intConfigCommonFolderCount + intConfigFolderCount
 1180:   If intRecordCount > 0 Then
-1190:       dbPopup.Visible = True
+1190:       dbPopup.Visible = blnEval
         Else
 1210:       dbPopup.Visible = False
         End If

@@ -227,7 +227,7 @@ L0:
     ''' </summary>
     Public Sub ExecuteShell(ByVal strFileorURL As String)
 10:       On Error Resume Next
-20:       If IO.Path.DirectorySeparatorChar = "/"c Then System.Diagnostics.Process.Start("xdg-open",  & strFileorURL & ) Else System.Diagnostics.Process.Start(strFileorURL)
+20:       If IO.Path.DirectorySeparatorChar = "/"c Then System.Diagnostics.Process.Start("xdg-open", """" & strFileorURL & """") Else System.Diagnostics.Process.Start(strFileorURL)
 30:       Err.Clear()
     End Sub
     Public Function GetAppFolderPath() As String
