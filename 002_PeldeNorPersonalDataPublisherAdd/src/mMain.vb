@@ -5,8 +5,8 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 ''' The add-in's commands. Publishing, updating, withdrawing and the mapping dialogs run in the
 ''' process exe (PUBLISHER_PROCESS_EXE), started with one "|"-separated command line: action, user,
 ''' e-mail, root folder path, StoreID, EntryID, item EntryIDs (CRLF), list key, execution mode (0
-''' folder list, 1 common list), action info, skip flag, item type; spaces are written as "*", and the whole
-''' line is quoted as one argument so that the CRLFs stay in it.
+''' folder list, 1 common list), action info, skip flag, item type; spaces are written as "*". The
+''' line goes as one quoted argument, backslashes doubled, so that it arrives whole, CRLFs included.
 ''' </summary>
 Public Module mMain
     Public Const VENDOR_SITE As String = "http://www.vendor.example/"
@@ -128,7 +128,7 @@ PROC_ERR:
             strCommand &= "|" & oufFolder.FolderPath & "|" & oufFolder.StoreID & "|" & oufFolder.EntryID
         End If
         If strFields.Length > 0 Then strCommand &= "|" & Join(strFields, "|")
-        Return """" & Replace(strCommand, " ", "*") & """"
+        Return """" & Replace(Replace(strCommand, " ", "*"), "\", "\\") & """"
     End Function
 
     Private Function GetItemType(ByVal ouiItem As Object) As Outlook.OlItemType

@@ -7,6 +7,8 @@ Module mCommands
 
     ''' <summary>The window the user works in: the explorer, or the inspector opened last.</summary>
     Private window As Object
+    ''' <summary>The ribbon menu opened last: a click looks there first, as in the open menu.</summary>
+    Private openMenu As ADXRibbonMenu
 
     Private ReadOnly HelpText As String() = {
         "folder <name or path>    switch the explorer to a folder (e.g. Contacts, \\Personal Folders\Inbox)",
@@ -18,7 +20,8 @@ Module mCommands
         "menu <id or caption>     open a ribbon menu (a dynamic one is filled) and print what it holds",
         "popup <caption or tag>   print what a command-bar popup holds",
         "click <id or caption>    click a ribbon button, or a command-bar button (also by tag)",
-        "press <caption>          press a button of the window that opened last (press OK; press close: its X)",
+        "press <caption>          press a button, check box, option or tree node of the window that opened last (press OK; press close: its X)",
+        "type <label> = <text>    type into the box beside a label of that window, or into a grid column's current row",
         "wait <seconds>           let Outlook run (timers, balloons, messages from other programs)",
         "quit                     close Outlook"}
 
@@ -39,6 +42,7 @@ Module mCommands
             Case "popup" : ShowPopup(arg)
             Case "click" : ClickControl(arg)
             Case "press" : PressButton(arg)
+            Case "type" : TypeText(arg)
             Case Else : Say("unknown command " & word & " (type help)")
         End Select
     End Sub
@@ -63,7 +67,9 @@ Module mCommands
     End Function
 
     Private Function Same(ByVal a As String, ByVal b As String) As Boolean
-        Return String.Equals(a.Replace("&", "").Trim(), b.Replace("&", "").Trim(), StringComparison.OrdinalIgnoreCase)
+        ' Access-key marks aside ("&Confirm && Add" is "Confirm & Add" or "Confirm Add"), and runs of blanks as one.
+        Return String.Equals(Text.RegularExpressions.Regex.Replace(a.Replace("&", ""), "\s+", " ").Trim(),
+                             Text.RegularExpressions.Regex.Replace(b.Replace("&", ""), "\s+", " ").Trim(), StringComparison.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>As Outlook does on a folder switch: FolderSwitch, then SelectionChange (nothing selected).</summary>
@@ -253,6 +259,7 @@ Module mCommands
             Return
         End If
         If menu.Dynamic Then menu.RaiseOnCreate()
+        openMenu = menu
         PrintRibbon(menu, 0)
         If Not menu.Controls.Any(Function(c) c.Visible) Then Say("  (empty)")
     End Sub
@@ -270,7 +277,8 @@ Module mCommands
 
     ''' <summary>A ribbon button gets the window as its context; a command-bar button is found by tag or caption.</summary>
     Private Sub ClickControl(ByVal arg As String)
-        Dim button As ADXRibbonButton = WindowRibbon().OfType(Of ADXRibbonButton)().FirstOrDefault(Function(b) b.Id = arg OrElse Same(b.Caption, arg))
+        Dim inMenu As IEnumerable(Of ADXRibbonItem) = If(openMenu IsNot Nothing AndAlso WindowRibbon().Contains(openMenu), RibbonControls(openMenu.Controls), {})
+        Dim button As ADXRibbonButton = inMenu.Concat(WindowRibbon()).OfType(Of ADXRibbonButton)().FirstOrDefault(Function(b) b.Id = arg OrElse Same(b.Caption, arg))
         If button IsNot Nothing Then
             Say("clicked " & button.Caption)
             button.PerformClick(window)
@@ -287,8 +295,8 @@ Module mCommands
     End Sub
 
     ''' <summary>
-    ''' Presses a button of the modal window opened last, as the user would with the mouse; "close"
-    ''' without such a button closes the window as its title bar's X does.
+    ''' Presses a button of the modal window opened last, or clicks a node of its tree, as the user
+    ''' would with the mouse; "close" without such a button closes the window as its title bar's X does.
     ''' </summary>
     Private Sub PressButton(ByVal arg As String)
         Dim frm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
@@ -296,11 +304,16 @@ Module mCommands
             Say("no window is open")
             Return
         End If
-        Dim usable As List(Of Button) = Buttons(frm).Where(Function(b) b.Visible AndAlso b.Enabled).ToList()
-        Dim target As Button = usable.FirstOrDefault(Function(b) Same(b.Text, arg))
-        If target IsNot Nothing Then
+        Dim usable As List(Of ButtonBase) = AllControls(frm).OfType(Of ButtonBase)().Where(Function(b) b.Visible AndAlso b.Enabled).ToList()
+        Dim target As ButtonBase = usable.FirstOrDefault(Function(b) Same(b.Text, arg))
+        Dim node As TreeNode = AllControls(frm).OfType(Of TreeView)().Where(Function(t) t.Visible).SelectMany(Function(t) Nodes(t.Nodes)).FirstOrDefault(Function(n) Same(n.Text, arg))
+        If target Is Nothing AndAlso node IsNot Nothing Then
+            node.TreeView.SelectedNode = node
+            Say("selected " & node.FullPath & " in " & frm.Text)
+        ElseIf target IsNot Nothing Then
             Say("pressed " & target.Text.Replace("&", "") & " in " & frm.Text)
-            target.PerformClick()
+            ' As a mouse click: a button acts, a check box toggles, an option is chosen.
+            GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
         ElseIf Same(arg, "close") Then
             Say("closed " & frm.Text)
             frm.Close()
@@ -309,12 +322,54 @@ Module mCommands
         End If
     End Sub
 
-    Private Iterator Function Buttons(ByVal parent As Control) As IEnumerable(Of Button)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is Button Then Yield CType(c, Button)
-            For Each b As Button In Buttons(c)
-                Yield b
+    Private Iterator Function Nodes(ByVal list As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        For Each n As TreeNode In list
+            Yield n
+            For Each inner As TreeNode In Nodes(n.Nodes)
+                Yield inner
             Next
         Next
     End Function
+
+    Private Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each inner As Control In AllControls(c)
+                Yield inner
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Types into the text box to the right of a label of the modal window opened last, or else into
+    ''' a grid column with that header, in the current row (the last row when none is current).
+    ''' </summary>
+    Private Sub TypeText(ByVal arg As String)
+        Dim frm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        Dim i As Integer = arg.IndexOf("="c)
+        If frm Is Nothing OrElse i < 0 Then
+            Say("type <label> = <text>, with a window open")
+            Return
+        End If
+        Dim name As String = arg.Substring(0, i).Trim().TrimEnd(":"c)
+        Dim text As String = arg.Substring(i + 1).Trim()
+        Dim visible As List(Of Control) = AllControls(frm).Where(Function(c) c.Visible).ToList()
+        Dim label As Control = visible.FirstOrDefault(Function(c) TypeOf c Is Label AndAlso Same(c.Text.Trim().TrimEnd(":"c), name))
+        Dim box As TextBox = If(label Is Nothing, Nothing, visible.OfType(Of TextBox)().Where(
+            Function(t) t.Parent Is label.Parent AndAlso t.Left >= label.Right AndAlso Math.Abs(t.Top - label.Top) < label.Height).OrderBy(Function(t) t.Left).FirstOrDefault())
+        If box IsNot Nothing Then
+            box.Text = text
+            Say("typed " & text & " into " & name)
+            Return
+        End If
+        For Each grid As DataGridView In visible.OfType(Of DataGridView)()
+            Dim column As DataGridViewColumn = grid.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) Same(c.HeaderText, name))
+            If column Is Nothing OrElse grid.Rows.Count = 0 Then Continue For
+            Dim row As Integer = If(grid.CurrentCell Is Nothing, grid.Rows.Count - 1, grid.CurrentCell.RowIndex)
+            grid.Rows(row).Cells(column.Index).Value = text
+            Say("typed " & text & " into " & name & " of row " & (row + 1))
+            Return
+        Next
+        Say("no box or grid column " & name & " in " & frm.Text)
+    End Sub
 End Module

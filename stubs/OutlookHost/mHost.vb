@@ -4,7 +4,7 @@
 ' Add-in Express stand-in (stubs/AddinExpress) and runs the WinForms message loop. Lines typed on
 ' standard input play the user and Outlook's events (see mCommands, or type "help"); each runs on
 ' the UI thread and ends with the line ">". The windows and tray balloons that the add-in shows
-' are printed as they open.
+' are printed as they open, and again when what they show changes.
 ' Start: OUTLOOK_STORE=store.xml MONO_IOMAP=all xvfb-run -a mono OutlookHost.exe
 
 Module mHost
@@ -15,7 +15,7 @@ Module mHost
 
     Private ui As SynchronizationContext
     Private ReadOnly windowOpened As New ManualResetEvent(False)
-    Private ReadOnly seenForms As New HashSet(Of Form)
+    Private ReadOnly seenForms As New Dictionary(Of Form, String)
     Private ReadOnly hookedIcons As New HashSet(Of NotifyIcon)
     Private WithEvents watchTimer As System.Windows.Forms.Timer
     Private ReadOnly outputLock As New Object
@@ -123,18 +123,21 @@ Module mHost
 
     ''' <summary>Prints each window and tray balloon that opened since the last look (UI thread).</summary>
     Friend Sub Watch()
-        seenForms.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
+        For Each gone As Form In seenForms.Keys.Where(Function(f) f.IsDisposed OrElse Not f.Visible).ToList()
+            seenForms.Remove(gone)
+        Next
         For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
             HookIcons(frm)
-            If Not frm.Visible OrElse seenForms.Contains(frm) Then Continue For
-            seenForms.Add(frm)
-            If frm.GetType().Name = "BalloonWindow" Then
-                ' Mono draws a balloon as a form that keeps its title and text in private fields.
-                Say("balloon: " & PrivateText(frm, "title") & ": " & PrivateText(frm, "text"))
-            Else
-                Say(If(frm.Modal, "window: ", "form: ") & frm.Text & TextOf(frm))
-                If frm.Modal Then windowOpened.Set()
-            End If
+            If Not frm.Visible Then Continue For
+            ' Mono draws a balloon as a form that keeps its title and text in private fields.
+            Dim shown As String = If(frm.GetType().Name = "BalloonWindow", "balloon: " & PrivateText(frm, "title") & ": " & PrivateText(frm, "text"),
+                                     If(frm.Modal, "window: ", "form: ") & frm.Text & TextOf(frm))
+            ' A window is printed again when what it shows has changed.
+            Dim before As String = Nothing
+            If seenForms.TryGetValue(frm, before) AndAlso before = shown Then Continue For
+            seenForms(frm) = shown
+            Say(shown)
+            If frm.Modal AndAlso before Is Nothing Then windowOpened.Set()
         Next
     End Sub
 
