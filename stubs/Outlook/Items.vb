@@ -224,68 +224,6 @@ Public MustInherit Class OutlookItem
         End Get
     End Property
 
-    Public Property Categories As String
-        Get
-            Return CType(GetValue("Categories"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Categories", value)
-        End Set
-    End Property
-
-    Public Property Importance As Integer
-        Get
-            Return CType(GetValue("Importance"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Importance", value)
-        End Set
-    End Property
-
-    Public Property Sensitivity As Integer
-        Get
-            Return CType(GetValue("Sensitivity"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Sensitivity", value)
-        End Set
-    End Property
-
-    Public Property BillingInformation As String
-        Get
-            Return CType(GetValue("BillingInformation"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BillingInformation", value)
-        End Set
-    End Property
-
-    Public Property Companies As String
-        Get
-            Return CType(GetValue("Companies"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Companies", value)
-        End Set
-    End Property
-
-    Public Property Mileage As String
-        Get
-            Return CType(GetValue("Mileage"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Mileage", value)
-        End Set
-    End Property
-
-    Public Property UnRead As Boolean
-        Get
-            Return CType(GetValue("UnRead"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("UnRead", value)
-        End Set
-    End Property
     Public ReadOnly Property Attachments As Attachments
         Get
             If attachmentsObject Is Nothing Then attachmentsObject = New Attachments(Me)
@@ -511,60 +449,6 @@ Public Class MailItem
         End Set
     End Property
 
-    Public Property CC As String
-        Get
-            Return CType(GetValue("CC"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("CC", value)
-        End Set
-    End Property
-
-    Public Property BCC As String
-        Get
-            Return CType(GetValue("BCC"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BCC", value)
-        End Set
-    End Property
-
-    Public Property SenderName As String
-        Get
-            Return CType(GetValue("SenderName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("SenderName", value)
-        End Set
-    End Property
-
-    Public Property SenderEmailAddress As String
-        Get
-            Return CType(GetValue("SenderEmailAddress"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("SenderEmailAddress", value)
-        End Set
-    End Property
-
-    Public Property SentOn As Date
-        Get
-            Return CType(GetValue("SentOn"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("SentOn", value)
-        End Set
-    End Property
-
-    Public Property ReceivedTime As Date
-        Get
-            Return CType(GetValue("ReceivedTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("ReceivedTime", value)
-        End Set
-    End Property
-
     Public Property FlagRequest As String
         Get
             Return CType(GetValue("FlagRequest"), String)
@@ -574,77 +458,6 @@ Public Class MailItem
         End Set
     End Property
 
-    Public Property FlagDueBy As Date
-        Get
-            Return CType(GetValue("FlagDueBy"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("FlagDueBy", value)
-        End Set
-    End Property
-
-    Public Property FlagIcon As Integer
-        Get
-            Return CType(GetValue("FlagIcon"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("FlagIcon", value)
-        End Set
-    End Property
-
-    Public Property ReadReceiptRequested As Boolean
-        Get
-            Return CType(GetValue("ReadReceiptRequested"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("ReadReceiptRequested", value)
-        End Set
-    End Property
-
-    Public Property ReplyRecipientNames As String
-        Get
-            Return CType(GetValue("ReplyRecipientNames"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("ReplyRecipientNames", value)
-        End Set
-    End Property
-
-    Public Property ConversationTopic As String
-        Get
-            Return CType(GetValue("ConversationTopic"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("ConversationTopic", value)
-        End Set
-    End Property
-
-    Public Property DownloadState As Integer
-        Get
-            Return CType(GetValue("DownloadState"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("DownloadState", value)
-        End Set
-    End Property
-
-    Public Property ExpiryTime As Date
-        Get
-            Return CType(GetValue("ExpiryTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("ExpiryTime", value)
-        End Set
-    End Property
-
-    Public Property DeferredDeliveryTime As Date
-        Get
-            Return CType(GetValue("DeferredDeliveryTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("DeferredDeliveryTime", value)
-        End Set
-    End Property
     Public Property HTMLBody As String
         Get
             Return GetHtml()
@@ -675,13 +488,13 @@ Public Class MailItem
     ''' <summary>Read from To, CC and BCC.</summary>
     Public ReadOnly Property Recipients As Recipients
         Get
-            Return New Recipients(Store, [To], CC, BCC)
+            Return New Recipients(Store, [To], CStr(GetValue("CC")), CStr(GetValue("BCC")))
         End Get
     End Property
 
     ''' <summary>Sends the mail: it goes to Sent Items with its recipients (To/CC/BCC must not all be empty). A sent mail is not sent again.</summary>
     Public Sub Send()
-        If Trim([To] & CC & BCC) = "" Then Throw New COMException("Outlook does not recognize one or more names.")
+        If Trim([To] & CStr(GetValue("CC")) & CStr(GetValue("BCC"))) = "" Then Throw New COMException("Outlook does not recognize one or more names.")
         If Props.ContainsKey("SentOn") Then Throw New COMException("The item has been moved or deleted.")
         Store.Change(Sub(p)
                          Dim now As DateTime = DateTime.Now
@@ -739,59 +552,6 @@ Public Class PostItem
         End Get
     End Property
 
-    Public Property SenderName As String
-        Get
-            Return CType(GetValue("SenderName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("SenderName", value)
-        End Set
-    End Property
-
-    Public Property SenderEmailAddress As String
-        Get
-            Return CType(GetValue("SenderEmailAddress"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("SenderEmailAddress", value)
-        End Set
-    End Property
-
-    Public Property SentOn As Date
-        Get
-            Return CType(GetValue("SentOn"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("SentOn", value)
-        End Set
-    End Property
-
-    Public Property ReceivedTime As Date
-        Get
-            Return CType(GetValue("ReceivedTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("ReceivedTime", value)
-        End Set
-    End Property
-
-    Public Property ExpiryTime As Date
-        Get
-            Return CType(GetValue("ExpiryTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("ExpiryTime", value)
-        End Set
-    End Property
-
-    Public Property ConversationTopic As String
-        Get
-            Return CType(GetValue("ConversationTopic"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("ConversationTopic", value)
-        End Set
-    End Property
     Public Property HTMLBody As String
         Get
             Return GetHtml()
@@ -853,7 +613,7 @@ Public Class ContactItem
         Get
             Dim v As String = CStr(GetValue("FullName"))
             If v <> "" Then Return v
-            Return Regex.Replace(FirstName & " " & MiddleName & " " & LastName, "\s+", " ").Trim()
+            Return Regex.Replace(CStr(GetValue("FirstName")) & " " & CStr(GetValue("MiddleName")) & " " & CStr(GetValue("LastName")), "\s+", " ").Trim()
         End Get
         Set(ByVal value As String)
             SetValue("FullName", value)
@@ -869,150 +629,6 @@ Public Class ContactItem
         End Get
         Set(ByVal value As String)
             MyBase.Subject = value
-        End Set
-    End Property
-
-    Public Property FirstName As String
-        Get
-            Return CType(GetValue("FirstName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("FirstName", value)
-        End Set
-    End Property
-
-    Public Property MiddleName As String
-        Get
-            Return CType(GetValue("MiddleName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("MiddleName", value)
-        End Set
-    End Property
-
-    Public Property LastName As String
-        Get
-            Return CType(GetValue("LastName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("LastName", value)
-        End Set
-    End Property
-
-    Public Property Title As String
-        Get
-            Return CType(GetValue("Title"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Title", value)
-        End Set
-    End Property
-
-    Public Property Suffix As String
-        Get
-            Return CType(GetValue("Suffix"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Suffix", value)
-        End Set
-    End Property
-
-    Public Property NickName As String
-        Get
-            Return CType(GetValue("NickName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("NickName", value)
-        End Set
-    End Property
-
-    Public Property FileAs As String
-        Get
-            Return CType(GetValue("FileAs"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("FileAs", value)
-        End Set
-    End Property
-
-    Public Property CompanyName As String
-        Get
-            Return CType(GetValue("CompanyName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("CompanyName", value)
-        End Set
-    End Property
-
-    Public Property Department As String
-        Get
-            Return CType(GetValue("Department"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Department", value)
-        End Set
-    End Property
-
-    Public Property JobTitle As String
-        Get
-            Return CType(GetValue("JobTitle"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("JobTitle", value)
-        End Set
-    End Property
-
-    Public Property OfficeLocation As String
-        Get
-            Return CType(GetValue("OfficeLocation"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("OfficeLocation", value)
-        End Set
-    End Property
-
-    Public Property ManagerName As String
-        Get
-            Return CType(GetValue("ManagerName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("ManagerName", value)
-        End Set
-    End Property
-
-    Public Property AssistantName As String
-        Get
-            Return CType(GetValue("AssistantName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("AssistantName", value)
-        End Set
-    End Property
-
-    Public Property Profession As String
-        Get
-            Return CType(GetValue("Profession"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Profession", value)
-        End Set
-    End Property
-
-    Public Property Gender As Integer
-        Get
-            Return CType(GetValue("Gender"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Gender", value)
-        End Set
-    End Property
-
-    Public Property Spouse As String
-        Get
-            Return CType(GetValue("Spouse"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Spouse", value)
         End Set
     End Property
 
@@ -1034,230 +650,6 @@ Public Class ContactItem
         End Set
     End Property
 
-    Public Property Email1DisplayName As String
-        Get
-            Return CType(GetValue("Email1DisplayName"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Email1DisplayName", value)
-        End Set
-    End Property
-
-    Public Property Email2Address As String
-        Get
-            Return CType(GetValue("Email2Address"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Email2Address", value)
-        End Set
-    End Property
-
-    Public Property Email3Address As String
-        Get
-            Return CType(GetValue("Email3Address"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Email3Address", value)
-        End Set
-    End Property
-
-    Public Property IMAddress As String
-        Get
-            Return CType(GetValue("IMAddress"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("IMAddress", value)
-        End Set
-    End Property
-
-    Public Property BusinessTelephoneNumber As String
-        Get
-            Return CType(GetValue("BusinessTelephoneNumber"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessTelephoneNumber", value)
-        End Set
-    End Property
-
-    Public Property HomeTelephoneNumber As String
-        Get
-            Return CType(GetValue("HomeTelephoneNumber"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeTelephoneNumber", value)
-        End Set
-    End Property
-
-    Public Property MobileTelephoneNumber As String
-        Get
-            Return CType(GetValue("MobileTelephoneNumber"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("MobileTelephoneNumber", value)
-        End Set
-    End Property
-
-    Public Property BusinessFaxNumber As String
-        Get
-            Return CType(GetValue("BusinessFaxNumber"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessFaxNumber", value)
-        End Set
-    End Property
-
-    Public Property PagerNumber As String
-        Get
-            Return CType(GetValue("PagerNumber"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("PagerNumber", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddress As String
-        Get
-            Return CType(GetValue("BusinessAddress"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddress", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddressStreet As String
-        Get
-            Return CType(GetValue("BusinessAddressStreet"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddressStreet", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddressCity As String
-        Get
-            Return CType(GetValue("BusinessAddressCity"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddressCity", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddressState As String
-        Get
-            Return CType(GetValue("BusinessAddressState"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddressState", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddressPostalCode As String
-        Get
-            Return CType(GetValue("BusinessAddressPostalCode"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddressPostalCode", value)
-        End Set
-    End Property
-
-    Public Property BusinessAddressCountry As String
-        Get
-            Return CType(GetValue("BusinessAddressCountry"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("BusinessAddressCountry", value)
-        End Set
-    End Property
-
-    Public Property HomeAddress As String
-        Get
-            Return CType(GetValue("HomeAddress"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddress", value)
-        End Set
-    End Property
-
-    Public Property HomeAddressStreet As String
-        Get
-            Return CType(GetValue("HomeAddressStreet"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddressStreet", value)
-        End Set
-    End Property
-
-    Public Property HomeAddressCity As String
-        Get
-            Return CType(GetValue("HomeAddressCity"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddressCity", value)
-        End Set
-    End Property
-
-    Public Property HomeAddressState As String
-        Get
-            Return CType(GetValue("HomeAddressState"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddressState", value)
-        End Set
-    End Property
-
-    Public Property HomeAddressPostalCode As String
-        Get
-            Return CType(GetValue("HomeAddressPostalCode"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddressPostalCode", value)
-        End Set
-    End Property
-
-    Public Property HomeAddressCountry As String
-        Get
-            Return CType(GetValue("HomeAddressCountry"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("HomeAddressCountry", value)
-        End Set
-    End Property
-
-    Public Property SelectedMailingAddress As Integer
-        Get
-            Return CType(GetValue("SelectedMailingAddress"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("SelectedMailingAddress", value)
-        End Set
-    End Property
-
-    Public Property WebPage As String
-        Get
-            Return CType(GetValue("WebPage"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("WebPage", value)
-        End Set
-    End Property
-
-    Public Property Birthday As Date
-        Get
-            Return CType(GetValue("Birthday"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("Birthday", value)
-        End Set
-    End Property
-
-    Public Property Anniversary As Date
-        Get
-            Return CType(GetValue("Anniversary"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("Anniversary", value)
-        End Set
-    End Property
 End Class
 
 Public Class AppointmentItem
@@ -1312,60 +704,6 @@ Public Class AppointmentItem
         End Set
     End Property
 
-    Public Property Duration As Integer
-        Get
-            Return CType(GetValue("Duration"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Duration", value)
-        End Set
-    End Property
-
-    Public Property AllDayEvent As Boolean
-        Get
-            Return CType(GetValue("AllDayEvent"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("AllDayEvent", value)
-        End Set
-    End Property
-
-    Public Property BusyStatus As Integer
-        Get
-            Return CType(GetValue("BusyStatus"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("BusyStatus", value)
-        End Set
-    End Property
-
-    Public Property Organizer As String
-        Get
-            Return CType(GetValue("Organizer"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Organizer", value)
-        End Set
-    End Property
-
-    Public Property RequiredAttendees As String
-        Get
-            Return CType(GetValue("RequiredAttendees"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("RequiredAttendees", value)
-        End Set
-    End Property
-
-    Public Property OptionalAttendees As String
-        Get
-            Return CType(GetValue("OptionalAttendees"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("OptionalAttendees", value)
-        End Set
-    End Property
-
     Public Property Resources As String
         Get
             Return CType(GetValue("Resources"), String)
@@ -1375,63 +713,10 @@ Public Class AppointmentItem
         End Set
     End Property
 
-    Public Property ReminderSet As Boolean
-        Get
-            Return CType(GetValue("ReminderSet"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("ReminderSet", value)
-        End Set
-    End Property
-
-    Public Property ReminderMinutesBeforeStart As Integer
-        Get
-            Return CType(GetValue("ReminderMinutesBeforeStart"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("ReminderMinutesBeforeStart", value)
-        End Set
-    End Property
-
-    Public Property IsRecurring As Boolean
-        Get
-            Return CType(GetValue("IsRecurring"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("IsRecurring", value)
-        End Set
-    End Property
-
-    Public Property MeetingStatus As Integer
-        Get
-            Return CType(GetValue("MeetingStatus"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("MeetingStatus", value)
-        End Set
-    End Property
-
-    Public Property ResponseStatus As Integer
-        Get
-            Return CType(GetValue("ResponseStatus"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("ResponseStatus", value)
-        End Set
-    End Property
-
-    Public Property RecurrenceState As Integer
-        Get
-            Return CType(GetValue("RecurrenceState"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("RecurrenceState", value)
-        End Set
-    End Property
     ''' <summary>Read from RequiredAttendees, OptionalAttendees and Resources.</summary>
     Public ReadOnly Property Recipients As Recipients
         Get
-            Return New Recipients(Store, RequiredAttendees, OptionalAttendees, Resources)
+            Return New Recipients(Store, CStr(GetValue("RequiredAttendees")), CStr(GetValue("OptionalAttendees")), Resources)
         End Get
     End Property
 End Class
@@ -1459,60 +744,6 @@ Public Class TaskItem
         End Get
     End Property
 
-    Public Property StartDate As Date
-        Get
-            Return CType(GetValue("StartDate"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("StartDate", value)
-        End Set
-    End Property
-
-    Public Property DueDate As Date
-        Get
-            Return CType(GetValue("DueDate"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("DueDate", value)
-        End Set
-    End Property
-
-    Public Property DateCompleted As Date
-        Get
-            Return CType(GetValue("DateCompleted"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("DateCompleted", value)
-        End Set
-    End Property
-
-    Public Property Status As Integer
-        Get
-            Return CType(GetValue("Status"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Status", value)
-        End Set
-    End Property
-
-    Public Property PercentComplete As Integer
-        Get
-            Return CType(GetValue("PercentComplete"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("PercentComplete", value)
-        End Set
-    End Property
-
-    Public Property Complete As Boolean
-        Get
-            Return CType(GetValue("Complete"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("Complete", value)
-        End Set
-    End Property
-
     Public Property Owner As String
         Get
             Return CType(GetValue("Owner"), String)
@@ -1522,68 +753,6 @@ Public Class TaskItem
         End Set
     End Property
 
-    Public Property Ownership As Integer
-        Get
-            Return CType(GetValue("Ownership"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Ownership", value)
-        End Set
-    End Property
-
-    Public Property DelegationState As Integer
-        Get
-            Return CType(GetValue("DelegationState"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("DelegationState", value)
-        End Set
-    End Property
-
-    Public Property Role As String
-        Get
-            Return CType(GetValue("Role"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Role", value)
-        End Set
-    End Property
-
-    Public Property TotalWork As Integer
-        Get
-            Return CType(GetValue("TotalWork"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("TotalWork", value)
-        End Set
-    End Property
-
-    Public Property ActualWork As Integer
-        Get
-            Return CType(GetValue("ActualWork"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("ActualWork", value)
-        End Set
-    End Property
-
-    Public Property ReminderSet As Boolean
-        Get
-            Return CType(GetValue("ReminderSet"), Boolean)
-        End Get
-        Set(ByVal value As Boolean)
-            SetValue("ReminderSet", value)
-        End Set
-    End Property
-
-    Public Property ReminderTime As Date
-        Get
-            Return CType(GetValue("ReminderTime"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("ReminderTime", value)
-        End Set
-    End Property
     ''' <summary>Always empty here (no assigned tasks).</summary>
     Public ReadOnly Property Recipients As Recipients
         Get
@@ -1639,27 +808,10 @@ Public Class JournalItem
         End Set
     End Property
 
-    Public Property Duration As Integer
-        Get
-            Return CType(GetValue("Duration"), Integer)
-        End Get
-        Set(ByVal value As Integer)
-            SetValue("Duration", value)
-        End Set
-    End Property
-
-    Public Property ContactNames As String
-        Get
-            Return CType(GetValue("ContactNames"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("ContactNames", value)
-        End Set
-    End Property
     ''' <summary>Read from ContactNames.</summary>
     Public ReadOnly Property Recipients As Recipients
         Get
-            Return New Recipients(Store, ContactNames)
+            Return New Recipients(Store, CStr(GetValue("ContactNames")))
         End Get
     End Property
 End Class

@@ -111,10 +111,10 @@ Public Class RDOAddressBook
     ''' OneAddress: at most one can be checked. Owner: the parent window (a Form).
     ''' </summary>
     Public Function ShowAddressBook(Optional ByVal Title As String = "Select Names", Optional ByVal OneAddress As Boolean = False,
-                                    Optional ByVal Owner As Object = Nothing) As RDORecipients
+                                    Optional ByVal Owner As Object = Nothing) As RDOAddressEntries
         Using dlg As New AddressBookDialog(AddressEntries, Title, OneAddress)
             If RDOSession.ShowModal(dlg, Owner) <> DialogResult.OK Then Return Nothing
-            Return New RDORecipients(dlg.Chosen)
+            Return New RDOAddressEntries(dlg.Chosen)
         End Using
     End Function
 End Class
@@ -167,56 +167,6 @@ Public Class RDOAddressEntry
     End Property
 
     Public ReadOnly Property SMTPAddress As String
-        Get
-            Return addressValue
-        End Get
-    End Property
-End Class
-
-''' <summary>The recipients chosen in the address book (Item: 1-based).</summary>
-Public Class RDORecipients
-    Implements IEnumerable
-    Private ReadOnly list As New List(Of RDORecipient)
-
-    Friend Sub New(ByVal entries As List(Of RDOAddressEntry))
-        For Each e As RDOAddressEntry In entries
-            list.Add(New RDORecipient(e.Name, e.Address))
-        Next
-    End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return list.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As RDORecipient
-        Get
-            Return list(CInt(Index) - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return list.GetEnumerator()
-    End Function
-End Class
-
-Public Class RDORecipient
-    Private ReadOnly nameValue As String
-    Private ReadOnly addressValue As String
-
-    Friend Sub New(ByVal n As String, ByVal a As String)
-        nameValue = n
-        addressValue = a
-    End Sub
-
-    Public ReadOnly Property Name As String
-        Get
-            Return nameValue
-        End Get
-    End Property
-
-    Public ReadOnly Property Address As String
         Get
             Return addressValue
         End Get
