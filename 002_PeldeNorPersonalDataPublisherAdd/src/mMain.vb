@@ -274,9 +274,8 @@ PROC_ERR:
         If objRegistrySettings.objConfiguredLists.DicList.ContainsKey(strKey) Then Return strKey
         blnCommonList = True
         strKey = GetKeyName(strSite, strList)
-        If Not GetCommonSharePointListsFolderType(ouiItem.Parent) Is Nothing Then
-            If GetCommonSharePointListsFolderType(ouiItem.Parent).DicList.ContainsKey(strKey) Then Return strKey
-        End If
+        Dim objCommonLists As cConfiguredLists = GetCommonConfiguredListsForThisOutlook(ouiItem.Parent)
+        If Not objCommonLists Is Nothing AndAlso objCommonLists.DicList.ContainsKey(strKey) Then Return strKey
         Return ""
     End Function
 
