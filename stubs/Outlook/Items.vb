@@ -632,15 +632,6 @@ Public Class ContactItem
         End Set
     End Property
 
-    Public Property Children As String
-        Get
-            Return CType(GetValue("Children"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Children", value)
-        End Set
-    End Property
-
     Public Property Email1Address As String
         Get
             Return CType(GetValue("Email1Address"), String)
@@ -677,46 +668,10 @@ Public Class AppointmentItem
         End Get
     End Property
 
-    Public Property Start As Date
-        Get
-            Return CType(GetValue("Start"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("Start", value)
-        End Set
-    End Property
-
-    Public Property [End] As Date
-        Get
-            Return CType(GetValue("End"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("End", value)
-        End Set
-    End Property
-
-    Public Property Location As String
-        Get
-            Return CType(GetValue("Location"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Location", value)
-        End Set
-    End Property
-
-    Public Property Resources As String
-        Get
-            Return CType(GetValue("Resources"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Resources", value)
-        End Set
-    End Property
-
     ''' <summary>Read from RequiredAttendees, OptionalAttendees and Resources.</summary>
     Public ReadOnly Property Recipients As Recipients
         Get
-            Return New Recipients(Store, CStr(GetValue("RequiredAttendees")), CStr(GetValue("OptionalAttendees")), Resources)
+            Return New Recipients(Store, CStr(GetValue("RequiredAttendees")), CStr(GetValue("OptionalAttendees")), CStr(GetValue("Resources")))
         End Get
     End Property
 End Class
@@ -742,15 +697,6 @@ Public Class TaskItem
         Get
             Return MyDefs
         End Get
-    End Property
-
-    Public Property Owner As String
-        Get
-            Return CType(GetValue("Owner"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Owner", value)
-        End Set
     End Property
 
     ''' <summary>Always empty here (no assigned tasks).</summary>
@@ -779,33 +725,6 @@ Public Class JournalItem
         Get
             Return MyDefs
         End Get
-    End Property
-
-    Public Property [Type] As String
-        Get
-            Return CType(GetValue("Type"), String)
-        End Get
-        Set(ByVal value As String)
-            SetValue("Type", value)
-        End Set
-    End Property
-
-    Public Property Start As Date
-        Get
-            Return CType(GetValue("Start"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("Start", value)
-        End Set
-    End Property
-
-    Public Property [End] As Date
-        Get
-            Return CType(GetValue("End"), Date)
-        End Get
-        Set(ByVal value As Date)
-            SetValue("End", value)
-        End Set
     End Property
 
     ''' <summary>Read from ContactNames.</summary>
