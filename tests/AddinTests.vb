@@ -152,6 +152,7 @@ Public Class AddinCommandTests
         Using objHost As AddinHost = StartHost()
             objHost.Send("click Preferences")
             objHost.Send("press When publishing the whole contents of a folder, prompt me for confirmation to go ahead")
+            objHost.Send("press Open the newly published SharePoint item in a web browser")
             objHost.Send("press Save")
         End Using
         Using objHost As AddinHost = StartHost()
@@ -160,6 +161,18 @@ Public Class AddinCommandTests
             Assert.True(objHost.WaitFor("New Item #1 published in SharePoint List"))
             ' Bob carries the SharePoint ID 7 of another list, so the folder skips him.
             Assert.Equal({"1|Anna Berg|anna.berg@example.com"}, Rows())
+            objHost.Send("wait 1")
+            Assert.Equal(ListURL & "/Lists/Contacts/AllItems.aspx" & vbLf, Opened())
+
+            Dim objCara As Object = oufContacts.Items.Add(Outlook.OlItemType.olContactItem)
+            objCara.FullName = "Cara Lind"
+            objCara.Save()
+            objHost.Send("select 3")
+            objHost.Send("menu Publish To...")
+            objHost.Send("click Contacts (" & ListURL & ")")
+            Assert.True(objHost.WaitFor("New Item #2 published in SharePoint List"))
+            objHost.Send("wait 1")
+            Assert.EndsWith(ListURL & "/Lists/Contacts/DispForm.aspx?ID=2" & vbLf, Opened())
             Assert.DoesNotContain(objHost.Output, Function(s) s.StartsWith("window: "))
         End Using
     End Sub
@@ -204,6 +217,7 @@ Public Class AddinCommandTests
             objHost.Output.Clear()
             objHost.Send("click License Information")
             Assert.True(objHost.WaitFor("days left to evaluate the product"))
+            objHost.Send("press Purchase a License")
             objHost.Send("press close")
 
             objHost.Send("click Help Topics")
@@ -212,7 +226,7 @@ Public Class AddinCommandTests
             objHost.Send("click About")
             Assert.Contains(objHost.Output, Function(s) s.StartsWith("window: About Personal DataPublisher Addin: Personal DataPublisher Addin Version 1.0.0.0"))
             objHost.Send("press OK")
-            Assert.Equal({IO.Path.Combine(TestsFolder, "PersonalDataPublisher.pdf"), "http://www.vendor.example/DataPublisherSP/VideoTour.asp", "http://www.vendor.example/DataPublisherSP/"},
+            Assert.Equal({"http://www.vendor.example/DataPublisherSP/Purchase.asp", IO.Path.Combine(TestsFolder, "PersonalDataPublisher.pdf"), "http://www.vendor.example/DataPublisherSP/VideoTour.asp", "http://www.vendor.example/DataPublisherSP/"},
                          Opened().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using
     End Sub

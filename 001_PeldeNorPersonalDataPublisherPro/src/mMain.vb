@@ -266,7 +266,7 @@ ShowCommonLevelConfigurationMapping:
                     strPublishedItemURL = mCommonCodes.fncClearEndSlash(mVariables.objSelectedConfigureList.ListSiteURL) & "/Lists/" & mVariables.objSelectedConfigureList.ListName & "/AllItems.aspx"
                     ' A failure to launch the browser is ignored, and the run still ends normally.
                     On Error Resume Next
-                    Call Process.Start(strPublishedItemURL)
+                    Call mFileHandling.ExecuteShell(strPublishedItemURL)
                     Err.Clear()
                 End If
             End If
@@ -1044,7 +1044,7 @@ PROC_ERR:
             ' Opening the browser does not depend on the embed setting.
             If blnOpenInBrowser Then
                 On Error Resume Next
-                Call Process.Start(strPublishedURL)
+                Call mFileHandling.ExecuteShell(strPublishedURL)
                 Err.Clear()
             End If
 

@@ -195,7 +195,7 @@ L0:
 
     Private Sub cmdBuyNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuyNow.Click
 10:     On Error Resume Next
-20:     System.Diagnostics.Process.Start("http://www.vendor.example/DataPublisherSP/Purchase.asp")
+20:     mFileHandling.ExecuteShell("http://www.vendor.example/DataPublisherSP/Purchase.asp")
 30:     Err.Clear()
     End Sub
 

@@ -66,6 +66,8 @@ Namespace FarPoint.Win.Spread
             grid.Dock = DockStyle.Fill
             grid.AllowUserToAddRows = False
             grid.AllowUserToDeleteRows = False
+            ' FarPoint opens a combo cell's list at one click; the grid begins editing on entering the cell.
+            grid.EditMode = DataGridViewEditMode.EditOnEnter
             Controls.Add(grid)
         End Sub
 
