@@ -221,27 +221,15 @@ End Class
 
 ''' <summary>The items selected in the explorer (1-based).</summary>
 Public Class Selection
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of Object)
     Private ReadOnly list As List(Of Object)
 
     Friend Sub New(ByVal items As List(Of Object))
         list = items
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return list.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Object
-        Get
-            Return list(CInt(Index) - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return list.GetEnumerator()
+    Protected Overrides Function Members() As List(Of Object)
+        Return list
     End Function
 End Class
 
@@ -266,7 +254,7 @@ End Class
 
 ''' <summary>The open inspectors; NewInspector is raised (on the caller's thread) when Display opens one.</summary>
 Public Class Inspectors
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of Inspector)
     Private ReadOnly store As Store
     Private ReadOnly open As New List(Of Inspector)
 
@@ -276,20 +264,8 @@ Public Class Inspectors
         store = s
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return open.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Inspector
-        Get
-            Return open(CInt(Index) - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return open.ToList().GetEnumerator()
+    Protected Overrides Function Members() As List(Of Inspector)
+        Return open.ToList()
     End Function
 
     Friend ReadOnly Property Active As Inspector
@@ -351,7 +327,7 @@ End Class
 
 ''' <summary>The recipients of an item, read from its To/CC/BCC (or attendee) texts (1-based).</summary>
 Public Class Recipients
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of Recipient)
     Private ReadOnly list As New List(Of Recipient)
 
     Friend Sub New(ByVal store As Store, ByVal ParamArray texts As String())
@@ -371,19 +347,7 @@ Public Class Recipients
         Next
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return list.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Recipient
-        Get
-            Return list(CInt(Index) - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return list.GetEnumerator()
+    Protected Overrides Function Members() As List(Of Recipient)
+        Return list
     End Function
 End Class

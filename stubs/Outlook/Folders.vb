@@ -148,7 +148,7 @@ End Class
 
 ''' <summary>The subfolders of a folder, or the store's top folders (Item: 1-based index or name).</summary>
 Public Class Folders
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of MAPIFolder)
     Private ReadOnly store As Store
     Private ReadOnly owner As MAPIFolder
 
@@ -157,28 +157,21 @@ Public Class Folders
         owner = parent
     End Sub
 
-    Private Function List() As List(Of MAPIFolder)
+    Protected Overrides Function Members() As List(Of MAPIFolder)
         store.Refresh()
         SyncLock store.Gate
             Return If(owner Is Nothing, store.Roots, owner.Children).ToList()
         End SyncLock
     End Function
 
-    Public ReadOnly Property Count As Integer
+    Default Public Overrides ReadOnly Property Item(ByVal Index As Object) As MAPIFolder
         Get
-            Return List().Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As MAPIFolder
-        Get
-            Dim l As List(Of MAPIFolder) = List()
             If TypeOf Index Is String Then
-                Dim f As MAPIFolder = l.FirstOrDefault(Function(x) String.Equals(x.NameValue, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                Dim f As MAPIFolder = Members().FirstOrDefault(Function(x) String.Equals(x.NameValue, CStr(Index), StringComparison.OrdinalIgnoreCase))
                 If f Is Nothing Then Throw New COMException("The folder " & CStr(Index) & " could not be found.")
                 Return f
             End If
-            Return l(CInt(Index) - 1)
+            Return MyBase.Item(Index)
         End Get
     End Property
 
@@ -206,10 +199,6 @@ Public Class Folders
                      End Sub)
         Return made
     End Function
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return List().GetEnumerator()
-    End Function
 End Class
 
 Public Delegate Sub ItemsEvents_ItemAddEventHandler(ByVal Item As Object)
@@ -221,7 +210,7 @@ Public Delegate Sub ItemsEvents_ItemAddEventHandler(ByVal Item As Object)
 ''' context when there is one.
 ''' </summary>
 Public Class Items
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of Object)
     Private ReadOnly folder As MAPIFolder
     Private handlers As ItemsEvents_ItemAddEventHandler
 
@@ -261,29 +250,23 @@ Public Class Items
         End Try
     End Sub
 
-    Private Function List() As List(Of OutlookItem)
+    ''' <summary>A snapshot: items moved away meanwhile are still visited by For Each.</summary>
+    Protected Overrides Function Members() As List(Of Object)
         folder.Store.Refresh()
         SyncLock folder.Store.Gate
-            Return folder.ItemList.ToList()
+            Return New List(Of Object)(folder.ItemList)
         End SyncLock
     End Function
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return List().Count
-        End Get
-    End Property
-
     ''' <summary>1-based index, or a subject.</summary>
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Object
+    Default Public Overrides ReadOnly Property Item(ByVal Index As Object) As Object
         Get
-            Dim l As List(Of OutlookItem) = List()
             If TypeOf Index Is String Then
-                Dim it As OutlookItem = l.FirstOrDefault(Function(x) x.Subject = CStr(Index))
+                Dim it As Object = Members().FirstOrDefault(Function(x) CType(x, OutlookItem).Subject = CStr(Index))
                 If it Is Nothing Then Throw New COMException("The item " & CStr(Index) & " could not be found.")
                 Return it
             End If
-            Return l(CInt(Index) - 1)
+            Return MyBase.Item(Index)
         End Get
     End Property
 
@@ -301,37 +284,29 @@ Public Class Items
         End If
         Return folder.Store.CreateUnsaved(cls, fallback, folder)
     End Function
-
-    ''' <summary>Enumerates a snapshot: items moved away meanwhile are still visited.</summary>
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return List().GetEnumerator()
-    End Function
 End Class
 
 ''' <summary>The views of a folder: its standard views, then those added (Item: 1-based index or name).</summary>
 Public Class Views
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of View)
     Private ReadOnly folder As MAPIFolder
 
     Friend Sub New(ByVal f As MAPIFolder)
         folder = f
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return folder.AllViews().Count
-        End Get
-    End Property
+    Protected Overrides Function Members() As List(Of View)
+        Return folder.AllViews()
+    End Function
 
-    Default Public ReadOnly Property Item(ByVal Index As Object) As View
+    Default Public Overrides ReadOnly Property Item(ByVal Index As Object) As View
         Get
-            Dim all As List(Of View) = folder.AllViews()
             If TypeOf Index Is String Then
-                Dim v As View = all.FirstOrDefault(Function(x) String.Equals(x.NameValue, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                Dim v As View = Members().FirstOrDefault(Function(x) String.Equals(x.NameValue, CStr(Index), StringComparison.OrdinalIgnoreCase))
                 If v Is Nothing Then Throw New COMException("The view " & CStr(Index) & " could not be found.")
                 Return v
             End If
-            Return all(CInt(Index) - 1)
+            Return MyBase.Item(Index)
         End Get
     End Property
 
@@ -349,10 +324,6 @@ Public Class Views
             folder.CustomViews.Add(v)
         End SyncLock
         Return v
-    End Function
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return folder.AllViews().GetEnumerator()
     End Function
 End Class
 

@@ -6,40 +6,34 @@ Imports System.Runtime.InteropServices
 
 ''' <summary>An item's user-defined properties (Item: 1-based index or name).</summary>
 Public Class UserProperties
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of UserProperty)
     Private ReadOnly owner As OutlookItem
 
     Friend Sub New(ByVal it As OutlookItem)
         owner = it
     End Sub
 
-    Private Function List() As List(Of UserProperty)
+    Protected Overrides Function Members() As List(Of UserProperty)
         owner.Store.Refresh()
         SyncLock owner.Store.Gate
             Return owner.UserProps.ToList()
         End SyncLock
     End Function
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return List().Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As UserProperty
+    Default Public Overrides ReadOnly Property Item(ByVal Index As Object) As UserProperty
         Get
             If TypeOf Index Is String Then
                 Dim u As UserProperty = Find(CStr(Index))
                 If u Is Nothing Then Throw New COMException("The property " & CStr(Index) & " could not be found.")
                 Return u
             End If
-            Return List()(CInt(Index) - 1)
+            Return MyBase.Item(Index)
         End Get
     End Property
 
     ''' <summary>The property with that name, or Nothing.</summary>
     Public Function Find(ByVal Name As String, Optional ByVal Custom As Object = Nothing) As UserProperty
-        Return List().FirstOrDefault(Function(x) String.Equals(x.NameValue, Name, StringComparison.OrdinalIgnoreCase))
+        Return Members().FirstOrDefault(Function(x) String.Equals(x.NameValue, Name, StringComparison.OrdinalIgnoreCase))
     End Function
 
     ''' <summary>Adds a property (or returns the one of that name); its value starts empty.</summary>
@@ -62,10 +56,6 @@ Public Class UserProperties
             owner.Dirty = True
         End SyncLock
     End Sub
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return List().GetEnumerator()
-    End Function
 End Class
 
 Public Class UserProperty
@@ -193,31 +183,20 @@ End Class
 
 ''' <summary>An item's attachments (Item: 1-based). Add takes a file path.</summary>
 Public Class Attachments
-    Implements IEnumerable
+    Inherits OneBasedCollection(Of Attachment)
     Private ReadOnly owner As OutlookItem
 
     Friend Sub New(ByVal it As OutlookItem)
         owner = it
     End Sub
 
-    Private Function List() As List(Of Attachment)
+    ''' <summary>A snapshot, so Delete inside For Each is fine.</summary>
+    Protected Overrides Function Members() As List(Of Attachment)
         owner.Store.Refresh()
         SyncLock owner.Store.Gate
             Return owner.AttachmentList.ToList()
         End SyncLock
     End Function
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return List().Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Attachment
-        Get
-            Return List()(CInt(Index) - 1)
-        End Get
-    End Property
 
     Public Function Add(ByVal Source As Object, Optional ByVal Type As Object = Nothing, Optional ByVal Position As Object = Nothing,
                         Optional ByVal DisplayName As Object = Nothing) As Attachment
@@ -229,11 +208,6 @@ Public Class Attachments
             owner.Dirty = True
         End SyncLock
         Return a
-    End Function
-
-    ''' <summary>Enumerates a snapshot, so Delete inside For Each is fine.</summary>
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return List().GetEnumerator()
     End Function
 End Class
 

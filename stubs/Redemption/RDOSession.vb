@@ -121,27 +121,15 @@ End Class
 
 ''' <summary>Address entries (Item: 1-based).</summary>
 Public Class RDOAddressEntries
-    Implements IEnumerable
+    Inherits Outlook.OneBasedCollection(Of RDOAddressEntry)
     Private ReadOnly list As List(Of RDOAddressEntry)
 
     Friend Sub New(ByVal l As List(Of RDOAddressEntry))
         list = l
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return list.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As RDOAddressEntry
-        Get
-            Return list(CInt(Index) - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return list.GetEnumerator()
+    Protected Overrides Function Members() As List(Of RDOAddressEntry)
+        Return list
     End Function
 End Class
 
