@@ -83,8 +83,15 @@ Public Class AddinCommandTests
         Return mRedemption.GetFieldValueFromItem(Contact(intIndex), strName, vbString, False)
     End Function
 
-    Private Function Opened() As String
-        Return If(IO.File.Exists(strOpened), IO.File.ReadAllText(strOpened), "")
+    ''' <summary>What xdg-open was handed, once that is intLines lines or 20 s have passed (it runs apart from the host).</summary>
+    Private Function Opened(ByVal intLines As Integer) As String
+        Dim strText As String = ""
+        For i As Integer = 1 To 40
+            strText = If(IO.File.Exists(strOpened), IO.File.ReadAllText(strOpened), "")
+            If strText.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length >= intLines Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Return strText
     End Function
 
     <Fact>
@@ -120,8 +127,7 @@ Public Class AddinCommandTests
             Assert.Equal("1|Anna Berg|anna@berg.example", Rows()(0))
 
             objHost.Send("click Open #1")
-            objHost.Send("wait 1")
-            Assert.Equal(ListURL & "/Lists/Contacts/DispForm.aspx?ID=1" & vbLf, Opened())
+            Assert.Equal(ListURL & "/Lists/Contacts/DispForm.aspx?ID=1" & vbLf, Opened(1))
 
             objHost.Send("click Untag #1")
             Assert.Equal("", Tag(1))
@@ -161,8 +167,7 @@ Public Class AddinCommandTests
             Assert.True(objHost.WaitFor("New Item #1 published in SharePoint List"))
             ' Bob carries the SharePoint ID 7 of another list, so the folder skips him.
             Assert.Equal({"1|Anna Berg|anna.berg@example.com"}, Rows())
-            objHost.Send("wait 1")
-            Assert.Equal(ListURL & "/Lists/Contacts/AllItems.aspx" & vbLf, Opened())
+            Assert.Equal(ListURL & "/Lists/Contacts/AllItems.aspx" & vbLf, Opened(1))
 
             Dim objCara As Object = oufContacts.Items.Add(Outlook.OlItemType.olContactItem)
             objCara.FullName = "Cara Lind"
@@ -171,8 +176,7 @@ Public Class AddinCommandTests
             objHost.Send("menu Publish To...")
             objHost.Send("click Contacts (" & ListURL & ")")
             Assert.True(objHost.WaitFor("New Item #2 published in SharePoint List"))
-            objHost.Send("wait 1")
-            Assert.EndsWith(ListURL & "/Lists/Contacts/DispForm.aspx?ID=2" & vbLf, Opened())
+            Assert.EndsWith(ListURL & "/Lists/Contacts/DispForm.aspx?ID=2" & vbLf, Opened(2))
             Assert.DoesNotContain(objHost.Output, Function(s) s.StartsWith("window: "))
         End Using
     End Sub
@@ -218,6 +222,7 @@ Public Class AddinCommandTests
             objHost.Send("click License Information")
             Assert.True(objHost.WaitFor("days left to evaluate the product"))
             objHost.Send("press Purchase a License")
+            Assert.Equal("http://www.vendor.example/DataPublisherSP/Purchase.asp" & vbLf, Opened(1))
             objHost.Send("press close")
 
             objHost.Send("click Help Topics")
@@ -227,7 +232,7 @@ Public Class AddinCommandTests
             Assert.Contains(objHost.Output, Function(s) s.StartsWith("window: About Personal DataPublisher Addin: Personal DataPublisher Addin Version 1.0.0.0"))
             objHost.Send("press OK")
             Assert.Equal({"http://www.vendor.example/DataPublisherSP/Purchase.asp", IO.Path.Combine(TestsFolder, "PersonalDataPublisher.pdf"), "http://www.vendor.example/DataPublisherSP/VideoTour.asp", "http://www.vendor.example/DataPublisherSP/"},
-                         Opened().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
+                         Opened(4).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using
     End Sub
 
