@@ -225,8 +225,11 @@ Public Class AddinCommandTests
             Assert.Equal("http://www.vendor.example/DataPublisherSP/Purchase.asp" & vbLf, Opened(1))
             objHost.Send("press close")
 
+            ' Each xdg-open has written its page before the next click, so the pages stand in the clicks' order.
             objHost.Send("click Help Topics")
+            Opened(2)
             objHost.Send("click Video Tour")
+            Opened(3)
             objHost.Send("click Home Page")
             objHost.Send("click About")
             Assert.Contains(objHost.Output, Function(s) s.StartsWith("window: About Personal DataPublisher Addin: Personal DataPublisher Addin Version 1.0.0.0"))
