@@ -89,6 +89,8 @@ Public Class PipeServer
         Catch ex As Exception
             ' Any exception ends this thread, after which the pipe accepts no further connections.
             MessageBox.Show(ex.Message)
+        Finally
+            If serverStream IsNot Nothing Then serverStream.Dispose()
         End Try
 
     End Sub
