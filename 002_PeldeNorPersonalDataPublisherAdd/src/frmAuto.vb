@@ -325,6 +325,7 @@ toError:
 310:    Exit Function
 toError:
 320:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "ucFolderMonitoring.SaveGlobalSettings")
+        SaveGlobalSettings = False
         Exit Function
     End Function
 
