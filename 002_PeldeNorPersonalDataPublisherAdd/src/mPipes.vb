@@ -27,7 +27,9 @@ Public Sub InterProcessMessages(iMsg As String)
 60:     If IsNumeric(iMsg) Then
 70:         On Error Resume Next
 80:         lngVersionKey = CType(iMsg, Long)
+            If Err.Number <> 0 Then lngVersionKey = -1
 90:         Err.Clear()
+            On Error GoTo ErrLbl
 
 100:        If lngVersionKey = 0 Then
                 'Sync settings
