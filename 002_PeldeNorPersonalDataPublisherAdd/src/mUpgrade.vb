@@ -51,8 +51,13 @@ Public Module mUpgrade
             'Read source into variable
 260:        On Error Resume Next
 270:        strVersionTxt = objClient.DownloadString(strSourceLink)
+            Dim blnDownloadFailed As Boolean = (Err.Number <> 0)
 280:        Err.Clear()
 290:        On Error GoTo ErrLbl
+            If blnDownloadFailed AndAlso blnSilent = False Then
+                PopupMessage("Unable to check for a newer version!", "Personal DataPublisher")
+                Exit Sub
+            End If
 
 300:        If Not strVersionTxt = "" Then
 310:            strVersionSplit = Split(strVersionTxt, "|")
