@@ -161,6 +161,8 @@ Partial Public NotInheritable Class cAMTLibLoader
 
                 _dllGetClassObjectPtr = Win32NativeMethods.GetProcAddress(_redemptionDllHandle, "DllGetClassObject")
                 If _dllGetClassObjectPtr.Equals(IntPtr.Zero) Then
+                    Win32NativeMethods.FreeLibrary(_redemptionDllHandle)
+                    _redemptionDllHandle = IntPtr.Zero
                     Throw New Exception("Could not retrieve a pointer to the 'DllGetClassObject' function exported by the dll")
                 End If
                 _dllGetClassObject = CType(Marshal.GetDelegateForFunctionPointer(_dllGetClassObjectPtr, GetType(DllGetClassObject)), DllGetClassObject)
@@ -178,11 +180,13 @@ Partial Public NotInheritable Class cAMTLibLoader
 
             ' Passing Nothing as the outer object means no aggregation. Asking for IUnknown
             ' assumes no other interface.
-            classFactory.CreateInstance(Nothing, IID_IUnknown, retVal)
-
-            ' Both references are the factory, which is not needed once the instance exists.
-            Marshal.ReleaseComObject(pUnknown)
-            Marshal.ReleaseComObject(classFactory)
+            Try
+                classFactory.CreateInstance(Nothing, IID_IUnknown, retVal)
+            Finally
+                ' Both references are the factory, which is not needed once the instance exists.
+                Marshal.ReleaseComObject(pUnknown)
+                Marshal.ReleaseComObject(classFactory)
+            End Try
         Finally
             _mutex.ReleaseMutex()
         End Try
