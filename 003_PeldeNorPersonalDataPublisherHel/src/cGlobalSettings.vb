@@ -166,10 +166,10 @@ ERROR_HANDLER:
 320:        Call objConfiguredLists.FromString(strConfiguredLists)
         End If
 
-340:    objMonitoredFolderSettingsList = New cMonitoredFolderDataList
+340:    If objMonitoredFolderSettingsList Is Nothing OrElse Not blnPartialLoad Then objMonitoredFolderSettingsList = New cMonitoredFolderDataList
 350:    If Not blnPartialLoad Then
-            ' The monitored folder list is always replaced, so a partial load leaves it empty and
-            ' drops any folders read before.
+            ' The monitored folder list is replaced only on a full load; a partial load keeps any
+            ' folders read before.
             Dim strPersonalMonitoredFolderSettingsList As String
 370:        strPersonalMonitoredFolderSettingsList = ReadSettingFromRegistry("", "PersonalMonitoredFoldersList", "")
 380:        objMonitoredFolderSettingsList.FromText(strPersonalMonitoredFolderSettingsList)
