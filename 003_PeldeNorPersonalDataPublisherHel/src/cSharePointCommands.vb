@@ -307,6 +307,7 @@ Public Sub FromString(ByVal StringToParse As String)
         Dim aryItem As Object
         Dim varValue As Object
         Dim objField As cSharePointField
+        If StringToParse = "" Then Exit Sub
 60:     aryDic = Split(StringToParse, ":")
 70:     For Each varValue In aryDic
 80:         aryItem = Split(varValue, ";")
