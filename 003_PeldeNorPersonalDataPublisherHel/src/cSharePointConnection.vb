@@ -301,6 +301,7 @@ L1:
 480:        End If
 
 490:        fLogin.ShowDialog()
+            objCookieContainer = Nothing
 
 500:        If Not Cancelled Then
 510:            If UserName <> "" Then
@@ -533,6 +534,7 @@ L1:
 520:        End If
 
 530:        fLogin.ShowDialog()
+            objCookieContainer = Nothing
 
 540:        If Not Cancelled Then
 550:            If UserName <> "" Then
@@ -693,6 +695,7 @@ L1:
 700:        End If
 
 710:        fLogin.ShowDialog()
+            objCookieContainer = Nothing
 
 720:        If Not Cancelled Then
 730:            If UserName <> "" Then
@@ -802,6 +805,7 @@ L1:
 370:            dctReturnValues.Add(objField.sURL, objField)
 
 380:        End If
+            If Err.Number <> 0 Then GoTo L0
 
             'for case that user try to create hyperlink
             'to point directly to the server document library.
