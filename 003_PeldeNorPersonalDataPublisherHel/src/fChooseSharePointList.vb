@@ -382,7 +382,7 @@ L0:
 1280:
         objSites = Nothing
 1290:
-        lblWarning.Visible = False
+        If lblWarning.Text = "" Or lblWarning.Text.StartsWith("Please wait") Then lblWarning.Visible = False
 1300:
         If Not objLists Is Nothing Then
 1310:
@@ -401,6 +401,7 @@ L1:
 1370:
         ' Stops the timer so a failed retrieval is not retried every tick.
         tmrRetrieve.Enabled = False
+        blnAlreadyLoaded = False
 1380:
         subGlobalErrorHandler(Err.Description, Err.Number, Erl, "fMain.RetreiveSharePointList")
     End Sub
@@ -596,7 +597,7 @@ L0:
         End If
         lngPos = InStrRev(LCase(strRawURL), ".aspx")
 340:
-        If lngPos > 0 Then
+        If lngPos > 0 And InStr(LCase(strRawURL), "/sitepages/") = 0 Then
 350:
             lngPos = InStrRev(LCase(strRawURL), "/")
 360:
@@ -615,11 +616,7 @@ L0:
 430:
         If lngPos > 0 Then
 440:
-            strActualSiteURL = Strings.Left(strRawURL, lngPos - 1)
-450:
-            lngEndPos = InStrRev(strActualSiteURL, "/")
-460:
-            strActualSiteURL = Strings.Left(strRawURL, lngEndPos)
+            strActualSiteURL = Strings.Left(strRawURL, lngPos)
 470:
             GetSiteURLAndListName = strActualSiteURL
 480:
@@ -757,7 +754,7 @@ L0:
             ' are ignored.
             saveURLsToRegistry = True
 250:
-            lngLast = UBound(objArray)
+            lngLast = 0
 260:
             strRawData = ""
 270:
@@ -766,6 +763,7 @@ L0:
                 If objItem <> "" Then
 290:
                     If lngLast < 19 Then
+                        lngLast = lngLast + 1
 300:
                         If strRawData = "" Then
 310:
