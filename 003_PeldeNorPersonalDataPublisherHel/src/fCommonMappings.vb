@@ -778,10 +778,7 @@ L0:
 
 90:         showProgressDialog()
 
-100:        If ConfigureListSetting Is Nothing Then
-                ConfigureListSetting = New cConfiguredList
-            End If
-
+100:        ConfigureListSetting = New cConfiguredList
 110:        ConfigureListSetting.Mappings = New cMappings
 
 120:        strKey = GetKeyName(tCaseListSiteURL, tCaseListName)
@@ -869,6 +866,7 @@ L0:
 
 280:            If LCase(strOldListURL) <> LCase(txtSharePointListURL.Text) Then
 290:                showProgressDialog()
+                    ConfigureListSetting = New cConfiguredList
 300:                ConfigureListSetting.Mappings = New cMappings
 
                     ' Built from the newly picked URL and name.
@@ -1016,7 +1014,8 @@ L0:
     ''' ConfigureListSetting must be set before this is called. Empty strMailPostType and
     ''' strFormType values are stored as "0". With a saved list, the list is loaded; without one,
     ''' Save is disabled and the form shrinks to 285 high. A saved Minimized state is restored as
-    ''' Normal, and the saved size applies only when the saved state is not Minimized.
+    ''' Normal, and the saved size applies only when the saved state is not Minimized, the saved
+    ''' height only with a saved list.
     ''' </summary>
     Public Sub LoadForm()
         'Purpose: Form Load events
@@ -1109,7 +1108,7 @@ L0:
 460:            Me.WindowState = FormWindowState.Normal
 470:        Else
 480:            Me.Width = .MappingUI_Width
-490:            Me.Height = .MappingUI_Height
+490:            If strSPListURL <> "" Then Me.Height = .MappingUI_Height
 500:        End If
 510:    End With
 520:    Exit Sub
@@ -1506,6 +1505,8 @@ L0:
 160:            If AddNewFieldToSharePointList(strSPField, strSPFieldType) = True Then
 170:                LoadSPList(tCaseListSiteURL, tCaseListName, tCaseListGUID, True)
 180:                FPS.ActiveSheet.SetText(e.Row, e.Column, strSPFieldSelected)
+                Else
+                    FPS.ActiveSheet.SetText(e.Row, e.Column, "")
 190:            End If
 200:        Else
 210:            FPS.ActiveSheet.SetText(e.Row, e.Column, strSPFieldSelected)
