@@ -653,6 +653,8 @@ L1:
 
                     'Set the SharePoint column cell value to the newly added field
                     FPS.ActiveSheet.SetText(e.Row, e.Column, strNewField)
+                Else
+                    FPS.ActiveSheet.SetText(e.Row, e.Column, "")
                 End If
             Else
                 FPS.ActiveSheet.SetText(e.Row, e.Column, strNewField)
@@ -748,7 +750,7 @@ L0:
                     showProgressDialog()
 
                     ' DefaultMapping auto load the first combo box.
-                    ConfigureListSetting.Mappings = New cMappings
+                    ConfigureListSetting = CopyListSetting(ConfigureListSetting)
 
                     ' The mapping is reset first and then replaced by any saved configuration for
                     ' this folder and the new list. Switching lists therefore brings up that
@@ -787,6 +789,23 @@ L0:
 L0:
         subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "fSharePointMapping.cmdSharePointListURL_Click")
     End Sub
+
+    Private Function CopyListSetting(ByVal objSource As cConfiguredList) As cConfiguredList
+        Dim objCopy As New cConfiguredList
+        With objCopy
+            .EntryID = objSource.EntryID
+            .strFolderPath = objSource.strFolderPath
+            .ListSiteURL = objSource.ListSiteURL
+            .ListName = objSource.ListName
+            .ListGUID = objSource.ListGUID
+            .blnFolderSpecific = objSource.blnFolderSpecific
+            .strFormType = objSource.strFormType
+            .strMailPostType = objSource.strMailPostType
+            .strMessageClass = objSource.strMessageClass
+            .Mappings = New cMappings
+        End With
+        Return objCopy
+    End Function
 
     Private Sub cmdClearApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClearApp.Click
         On Error GoTo L0
@@ -1000,12 +1019,12 @@ L0:
         With objUISettings
             Me.WindowState = .MappingUI_WindowState
             ' A minimized state is never restored. The saved size is applied only when the state
-            ' is not minimized.
+            ' is not minimized, and the saved height only when a list is set.
             If Me.WindowState = FormWindowState.Minimized Then
                 Me.WindowState = FormWindowState.Normal
             Else
                 Me.Width = .MappingUI_Width
-                Me.Height = .MappingUI_Height
+                If strFormType <> "" Then Me.Height = .MappingUI_Height
             End If
         End With
 
@@ -1097,7 +1116,7 @@ L0:
                     showProgressDialog()
 
                     ' DefaultMapping auto load the first combo box.
-                    ConfigureListSetting.Mappings = New cMappings
+                    ConfigureListSetting = CopyListSetting(ConfigureListSetting)
 
                     Dim strKeyNameFolder As String
 
@@ -1676,6 +1695,8 @@ L0:
         Else
             lblDefaultClass.Text = "IPM.Post"
         End If
+
+        If cboPostMail.SelectedIndex >= 0 Then ConfigureListSetting.strMailPostType = cboPostMail.SelectedIndex
 
         If Not blnJustLoaded Then LoadDefault()
 
