@@ -167,8 +167,9 @@ L0:
 200:            SubStrPos = InStr(SubStrPos, strBodyForSearch, "<img")
 210:            ImgSrc = InStr(SubStrPos, strBodyForSearch, "src=""")
 220:            EndQuoteChar = """"
-230:            If ImgSrc = 0 Then
-240:                ImgSrc = InStr(SubStrPos, strBodyForSearch, "src='")
+230:            EndQuotePos = InStr(SubStrPos, strBodyForSearch, "src='")
+240:            If EndQuotePos > 0 And (ImgSrc = 0 Or EndQuotePos < ImgSrc) Then
+                    ImgSrc = EndQuotePos
 250:                EndQuoteChar = "'"
 260:            End If
 270:            If ImgSrc > 0 Then
