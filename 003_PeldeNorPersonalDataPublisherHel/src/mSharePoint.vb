@@ -686,9 +686,14 @@ L0:
 1150:                           strFileName = My.Computer.FileSystem.GetName(objNamePair.FieldValue)
 1160:                           On Error Resume Next
 1170:                           objSharePoint.objSOAPLists.AddAttachment(strUseListFromSharePoint, strNewID, strFileName, FileToByte(objNamePair.FieldValue))
-1180:                           On Error Resume Next
-1190:                           My.Computer.FileSystem.DeleteFile(objNamePair.FieldValue)
-1200:                           Err.Clear()
+                                If Err.Number <> 0 Then
+                                    subGlobalErrorHandler(Err.Description & vbCrLf & vbCrLf & objNamePair.FieldValue, Err.Number, Erl(), "modSharePoint.PerformSharePointOperation")
+                                    Err.Clear()
+                                Else
+1180:                               On Error Resume Next
+1190:                               My.Computer.FileSystem.DeleteFile(objNamePair.FieldValue)
+1200:                               Err.Clear()
+                                End If
 1210:                       End If
 1220:                   Next objNamePair
 1230:               End If
@@ -794,8 +799,7 @@ L6:
 430:                On Error Resume Next
 440:                strFileName = getSharePointFriendlyFileName(olFile.FileName)
 450:                strFilePath = strTempDirectory & "\" & strFileName
-460:                If My.Computer.FileSystem.FileExists(strFilePath) Then My.Computer.FileSystem.DeleteFile(strFilePath)
-470:                olFile.SaveAsFile(strFilePath)
+460:                If Not My.Computer.FileSystem.FileExists(strFilePath) Then olFile.SaveAsFile(strFilePath)
 480:                Err.Clear()
 490:                On Error GoTo L2
 500:                If My.Computer.FileSystem.FileExists(strFilePath) Then
@@ -835,7 +839,7 @@ L6:
             ' The .msg entry is added even if SaveAs failed. The upload loop skips entries whose
             ' file does not exist. If the key is already present, the Add fails under Resume Next
             ' and the earlier entry stays.
-            dictAttachments.Add(objNamePair.FieldName, objNamePair)
+            dictAttachments.Add(LCase(objNamePair.FieldName), objNamePair)
 
 
 740:    End If
