@@ -52,11 +52,13 @@ Public Module mUpdate
 250:    If fForm.ShowDialog = Windows.Forms.DialogResult.Yes Then
 260:        ExecuteShell(strToDownloadSetupURL)
 270:    End If
+275:    fForm.Dispose()
 
 280:    Exit Sub
 ' Erl reports the last numbered label reached, so keep the numeric labels when editing.
 L0:
 290:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "Upgrade.ShowHTMLUpgradeContent")
+        If fForm IsNot Nothing Then fForm.Dispose()
     End Sub
 
 
