@@ -42,13 +42,14 @@ Public Module modErrorHandling
     Public Sub subGlobalErrorHandler(ByVal strErrorDescription As String, ByVal intErrorNumber As Long, ByVal intErrorLine As Integer, ByVal strSubRoutine As String)
 
 10:
+    Dim strErrSource As String = Err.Source
 20:     On Error GoTo L1
 30:     Err.Clear()
 40:     Dim strReport As String = "Personal Publisher Helper: " & fncAppVersion() & vbNewLine
 50:     strReport = strReport & "In Outlook version: " & intOutlookVersion & " (" & GetOutlookBitness() & ")" & vbNewLine
 60:     strReport = strReport & "At Line: " & intErrorLine & vbNewLine
 70:     strReport = strReport & "In Function: " & strSubRoutine & vbNewLine
-80:     strReport = strReport & "Source: " & Err.Source & vbNewLine
+80:     strReport = strReport & "Source: " & strErrSource & vbNewLine
 90:     strReport = strReport & "Exception Number: " & intErrorNumber & vbNewLine
 100:    strReport = strReport & "Exception Description: " & strErrorDescription & vbNewLine
 110:    strReport = strReport & "OS:" & My.Computer.Info.OSVersion & " (" & My.Computer.Info.OSPlatform & ")" & vbNewLine
@@ -93,12 +94,12 @@ L1:
 100:                   On Error Resume Next
 110:                   .Save()
 120:                   .Display()
-130:                     Err.Clear()
                    
                End With
 140:           NewEmail = Nothing
 150:            If Err.Number <> 0 Then
 160:                 MsgBox("Failed to send error email using MS Outlook!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Personal Publisher Helper")
+                     Err.Clear()
 170:            End If
 180:        End If
 190:        NewEmail = Nothing
