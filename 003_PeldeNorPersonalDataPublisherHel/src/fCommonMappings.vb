@@ -838,6 +838,8 @@ L0:
         End If
 
 130:    fChooseList.ShowDialog()
+        ' Mono leaves this form disabled when the chooser ends its dialog by hiding itself.
+        Me.Enabled = True
 
 140:    Me.TopMost = True
 

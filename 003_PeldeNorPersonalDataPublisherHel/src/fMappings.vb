@@ -723,6 +723,8 @@ L0:
         If Trim(txtSharePointListURL.Text) = "" Then fChooseList.blnLoadSavedListSettings = False
 
         fChooseList.ShowDialog()
+        ' Mono leaves this form disabled when the chooser ends its dialog by hiding itself.
+        Me.Enabled = True
 
         Me.TopMost = True
         ' From here on errors fall through to the next statement, so a failure in the rest of this
