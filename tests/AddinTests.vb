@@ -211,6 +211,9 @@ Public Class AddinCommandTests
             IO.File.WriteAllText(objServer.DataFile & ".version.txt", "900|2020-01-01|0.9.0.0")
             objHost.Send("click Check Updates")
             Assert.True(objHost.WaitFor("balloon: Personal DataPublisher: No version newer than (Version 1.0.0.0) released yet!"))
+            IO.File.Delete(objServer.DataFile & ".version.txt")
+            objHost.Send("click Check Updates")
+            Assert.True(objHost.WaitFor("balloon: Personal DataPublisher: Unable to check for a newer version!"))
 
             objHost.Send("click License Information")
             objHost.Send("type Registered Email = pat.doe@example.com")

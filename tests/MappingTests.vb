@@ -259,6 +259,58 @@ Public Class MappingTests
     End Sub
 
     ''' <summary>
+    ''' Specify URL in a saved mapping moves it to a list without one, picked from the address of a
+    ''' page of the site's SitePages: the new list is stored beside the saved one, which keeps its
+    ''' list and fields, and the site goes first in a full history of twenty addresses, which keeps
+    ''' the nineteen newest after it.
+    ''' </summary>
+    <Fact>
+    Public Sub EditMapping_AnotherListIsStoredBesideTheSavedOneAndTheSiteHistoryKeepsItsNewest()
+        Dim oua As Outlook.Application = NewOutlookStore()
+        Using server As New SharePointServer()
+            server.RememberLogin()
+            Dim objFolder As Outlook.MAPIFolder = oua.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
+            Dim strKey As String = SaveContactsMapping(objFolder, server.SiteURL)
+            WriteSettingToRegistry("", "URLsList", String.Join(vbCrLf, Enumerable.Range(1, 20).Select(Function(i) "http://sp" & i & ".example")))
+            StartMappingMode(objFolder, True)
+            Dim colShown As New List(Of String)
+            Using watch As New DialogWatch(Answering(
+                Function(frm)
+                    If TypeOf frm Is fChooseSharePointList Then
+                        PickList(frm, server.SiteURL & "/SitePages/Home.aspx", "Tasks", colShown)
+                    ElseIf TypeOf frm Is fMappings Then
+                        If frm.Tag Is Nothing Then
+                            frm.Tag = "switching"
+                            frm.BeginInvoke(Sub()
+                                                Ctl(Of Button)(frm, "cmdSharePointListURL").PerformClick()
+                                                Sheet(frm).SetText(Row(frm, "FullName"), 2, "Title")
+                                                Ctl(Of Button)(frm, "cmdSave").PerformClick()
+                                            End Sub)
+                        End If
+                    Else
+                        Return False
+                    End If
+                    Return True
+                End Function))
+                mVariables.fMappingDialog = New fMappings
+                mVariables.fMappingDialog.ConfigureListSetting = mAddin.objRegistrySettings.GetConfigureListFromKey(strKey)
+                mVariables.fMappingDialog.LoadForm()
+                mVariables.fMappingDialog.ShowDialog()
+                Assert.Empty(watch.Seen)
+            End Using
+
+            Dim objSettings As New cGlobalSettings
+            objSettings.ReadSettings(False)
+            Assert.Equal("Contacts", objSettings.GetConfigureListFromKey(strKey).ListName)
+            Assert.Equal("Title", objSettings.GetConfigureListFromKey(strKey).Mappings.GetSharePointField("FullName"))
+            Assert.Equal("Tasks", objSettings.GetConfigureListFromKey(GetKeyNameFolder(objFolder.EntryID, server.SiteURL, "Tasks")).ListName)
+            Dim arrHistory() As String = Split(ReadSettingFromRegistry("", "URLsList", ""), vbCrLf)
+            Assert.Equal(20, arrHistory.Length)
+            Assert.Equal({LCase(server.SiteURL) & "/", "http://sp1.example", "http://sp19.example"}, {arrHistory(0), arrHistory(1), arrHistory(19)})
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Save keeps the dialog open with its message when no field is mapped, or when two Outlook
     ''' fields go to one column that is not a note; the stored mapping stays as it was.
     ''' </summary>
