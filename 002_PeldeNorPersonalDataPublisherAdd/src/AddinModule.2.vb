@@ -1,6 +1,0 @@
-Imports AddinExpress.MSO
-Imports Microsoft.Office.Interop
-Partial Public Class AddinModule
-    Inherits AddinExpress.MSO.ADXAddinModule
-
-End Class
