@@ -867,7 +867,7 @@ L0:
 
         subSetupGrid()
 
-        Dim strFormType As String
+        Dim strSPListURL As String
         Dim strCustomMessageClass As String
 
         With ConfigureListSetting
@@ -876,12 +876,10 @@ L0:
             tCaseListName = .ListName
             tCaseListGUID = .ListGUID
 
-            ' strFormType here holds the list path shown in txtSharePointListURL, not the form
-            ' type.
-            strFormType = Trim(.ListSiteURL)
+            strSPListURL = Trim(.ListSiteURL)
 
-            If strFormType <> "" Then
-                strFormType = fncClearEndSlash(strFormType) & "/Lists/" & Trim(.ListName)
+            If strSPListURL <> "" Then
+                strSPListURL = fncClearEndSlash(strSPListURL) & "/Lists/" & Trim(.ListName)
             End If
 
         End With
@@ -1000,7 +998,7 @@ L0:
             End If
             blnJustLoaded = False
 
-            txtSharePointListURL.Text = strFormType
+            txtSharePointListURL.Text = strSPListURL
             If Trim(txtSharePointListURL.Text) <> "" Then
                 ' The fields must be in the grid before the list is loaded, because ApplyMappings
                 ' builds the combos and applies the saved mapping row by row.
@@ -1026,7 +1024,7 @@ L0:
                 Me.WindowState = FormWindowState.Normal
             Else
                 Me.Width = .MappingUI_Width
-                If strFormType <> "" Then Me.Height = .MappingUI_Height
+                If strSPListURL <> "" Then Me.Height = .MappingUI_Height
             End If
         End With
 
