@@ -944,7 +944,9 @@ PROC_ERR:
         On Error GoTo PROC_ERR
 
         If varAttachments.Count > 0 Then
-            For Each objAttachment In varAttachments
+            ' Backwards by index, as a deletion moves the attachments after it down by one.
+            For intIndex As Integer = varAttachments.Count To 1 Step -1
+                objAttachment = varAttachments.Item(intIndex)
                 strCFID = ""
 
                 strCFID = Trim(objAttachment.Fields(923926558))
@@ -1105,10 +1107,11 @@ PROC_ERR:
 
                     strOrgBody = mRedemption.GetSafeBodyFromOutlookItem(objOutlookItem, True)
 
+                    ' The old line goes with its "SharePoint URL: " label.
                     If strExistingItemSiteURL <> "" Then
-                        strOrgBody = Replace(strOrgBody, strExistingItemSiteURL & vbCrLf & vbCrLf, "")
-                        strOrgBody = Replace(strOrgBody, strExistingItemSiteURL & vbCrLf, "")
-                        strOrgBody = Replace(strOrgBody, strExistingItemSiteURL, "")
+                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False) & vbCrLf & vbCrLf, "")
+                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False) & vbCrLf, "")
+                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False), "")
                     End If
                     strNBSP = GetEmbeddedURLFormatValue(strPublishedURL, CaseID, False)
                     ' The plain line always goes first, followed by a blank line, after old copies

@@ -156,17 +156,30 @@ Public Class PublishTests
     End Sub
 
     <Fact>
-    Public Sub MoveProcessedItems_PutsThePublishedContactInPublishedItems()
-        UseSettings(Sub(s) s.intMoveCopyProcessedItemsTo = CopyMoveTo.MovetoCurrentFolderSubfolder)
+    Public Sub MoveProcessedItems_PutsThePublishedContactWithoutItsAttachmentsInPublishedItems()
+        UseSettings(Sub(s)
+                        s.intMoveCopyProcessedItemsTo = CopyMoveTo.MovetoCurrentFolderSubfolder
+                        s.intRetainAttachmentsInSharePoint = -1 : s.intRemoveAttachmentsFromOutlook = -1
+                    End Sub)
+        Dim objAnna As Object = Item(idAnna)
+        For Each strName As String In {"a.txt", "b.txt", "c.txt"}
+            IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetTempPath(), strName), strName)
+            objAnna.Attachments.Add(IO.Path.Combine(IO.Path.GetTempPath(), strName))
+        Next
+        objAnna.Save()
         mMain.CreateUpdateItemToSharePoint(oufContacts.StoreID, idAnna)
         Assert.Equal("Published Items", Item(idAnna).Parent.Name)
         Assert.Equal(1, oufContacts.Items.Count)
+        Assert.Equal(0, Item(idAnna).Attachments.Count)
         Assert.Empty(objWatch.Seen)
     End Sub
 
     <Fact>
     Public Sub Republish_ItemFromAnotherListIsRefusedOrPublishedAnew()
         ' Bob carries the SharePoint ID 7 without this list's site and name.
+        Dim objBob As Object = Item(idBob)
+        objBob.Body = "Met at the fair."
+        objBob.Save()
         UseSettings(Sub(s) s.intDontAllowRepublish = -1)
         mMain.CreateUpdateItemToSharePoint(oufContacts.StoreID, idBob)
         Assert.Empty(Rows())
@@ -182,6 +195,7 @@ Public Class PublishTests
         mMain.CreateUpdateItemToSharePoint(oufContacts.StoreID, idBob)
         Assert.Equal({"2|Bob Stone|bob@example.com"}, Rows())
         Assert.Equal("2", Tag(idBob, "SharePointItemID"))
+        Assert.Equal("SharePoint URL: " & objList.ListSiteURL & "/Lists/Contacts/DispForm.aspx?ID=2" & vbCrLf & vbCrLf & "Met at the fair.", Item(idBob).Body)
         Assert.Empty(objWatch.Seen)
     End Sub
 

@@ -177,7 +177,7 @@ Public Class SafeReportItem
     Inherits SafeItem
 End Class
 
-''' <summary>The attachments of the wrapped item (Item: 1-based). For Each visits a snapshot, so Delete inside it is fine.</summary>
+''' <summary>The attachments of the wrapped item (Item: 1-based). For Each walks the live collection by index, as a COM enumerator does.</summary>
 Public Class SafeAttachments
     Implements IEnumerable
     Private ReadOnly owner As Outlook.OutlookItem
@@ -198,12 +198,12 @@ Public Class SafeAttachments
         End Get
     End Property
 
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Dim l As New List(Of SafeAttachment)
-        For Each a As Outlook.Attachment In owner.Attachments
-            l.Add(New SafeAttachment(a))
-        Next
-        Return l.GetEnumerator()
+    Public Iterator Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Dim i As Integer = 1
+        Do While i <= Count
+            Yield Item(i)
+            i += 1
+        Loop
     End Function
 End Class
 
