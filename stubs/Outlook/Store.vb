@@ -184,7 +184,10 @@ Friend NotInheritable Class Store
 
     Private Sub WriteFile()
         Dim tmp As String = Path & "." & Process.GetCurrentProcess().Id.ToString() & ".tmp"
-        ToXml().Save(tmp)
+        ' Line breaks as entities keep a body's CR LF, which reading the file would make a bare LF.
+        Using w As Xml.XmlWriter = Xml.XmlWriter.Create(tmp, New Xml.XmlWriterSettings With {.Indent = True, .NewLineHandling = Xml.NewLineHandling.Entitize})
+            ToXml().Save(w)
+        End Using
         If File.Exists(Path) Then
             File.Replace(tmp, Path, Nothing)
         Else
