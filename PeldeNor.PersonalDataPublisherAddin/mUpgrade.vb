@@ -44,9 +44,9 @@ Public Module mUpgrade
             Dim strUpgradeConfirmationPopupMsg As String
             Dim strPopupReleaseInfo As String
 
-230:        strSourceLink = "http://www.addin-updates.example/DataPublisherSP/Updates/VersionInfo.txt"
+230:        strSourceLink = "https://www.addin-updates.example/DataPublisherSP/Updates/VersionInfo.txt"
 240:        strVersionTxt = ""
-250:        strUpgradeLink = "http://www.addin-updates.example/downloads/"
+250:        strUpgradeLink = "https://www.addin-updates.example/downloads/"
 
             'Read source into variable
 260:        On Error Resume Next

@@ -20,11 +20,31 @@ Public Class SharePointServer
         If strVersionInfo IsNot Nothing Then
             Dim strVersionFile As String = DataFile & ".version.txt"
             IO.File.WriteAllText(strVersionFile, strVersionInfo)
-            strArgs &= " """ & strVersionFile & """"
+            strArgs &= " """ & strVersionFile & """ """ & VendorCertificate() & """"
         End If
         objProcess = Process.Start(New ProcessStartInfo("mono", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         objProcess.StandardOutput.ReadLine()
     End Sub
+
+    ''' <summary>
+    ''' A certificate for the vendor's update site, made once a run and trusted in the run's home
+    ''' folder, as the README's start does it.
+    ''' </summary>
+    Private Shared Function VendorCertificate() As String
+        Dim strBase As String = IO.Path.Combine(IO.Path.GetTempPath(), "vendor")
+        If Not IO.File.Exists(strBase & ".pfx") Then
+            For Each strCommand As String In {"openssl req -x509 -newkey rsa:2048 -nodes -days 30 -keyout {0}.key -out {0}.pem -subj /CN=www.addin-updates.example -addext subjectAltName=DNS:www.addin-updates.example",
+                                              "openssl pkcs12 -export -in {0}.pem -inkey {0}.key -out {0}.pfx -passout pass: -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1",
+                                              "cert-sync --quiet --user {0}.pem"}
+                Dim strParts() As String = String.Format(strCommand, strBase).Split(" "c)
+                Using objProcess As Process = Process.Start(New ProcessStartInfo(strParts(0), String.Join(" ", strParts.Skip(1))) With {.UseShellExecute = False, .RedirectStandardError = True})
+                    objProcess.StandardError.ReadToEnd()
+                    objProcess.WaitForExit()
+                End Using
+            Next
+        End If
+        Return strBase & ".pfx"
+    End Function
 
     ''' <summary>
     ''' The example data's team site, as a user types it.

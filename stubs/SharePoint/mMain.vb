@@ -1,7 +1,9 @@
 ' Stand-in for a SharePoint server's web services (Lists, Webs, UserGroup and Authentication; see
 ' mServices) over a data file (see cStore). Used as an HTTP proxy, it also stands in for the
 ' vendor's sites: the update file VersionInfo.txt and the licence registration page, which refuses.
-' Start: mono SharePoint.exe <port> <data file> [<VersionInfo file>]
+' Given a certificate (.pfx), it answers a proxy's CONNECT with TLS under that certificate, and
+' then serves the update file only there, as a site that is reached by https alone.
+' Start: mono SharePoint.exe <port> <data file> [<VersionInfo file> [<certificate .pfx>]]
 ' It listens on 127.0.0.1 with its own small HTTP loop, since HttpListener here serves neither
 ' another host name nor a proxy's absolute request URI.
 
@@ -9,14 +11,16 @@ Module mMain
 
     Public Store As cStore
     Private VersionInfoFile As String = ""
+    Private Certificate As Security.Cryptography.X509Certificates.X509Certificate2
 
     Sub Main(ByVal args() As String)
         If args.Length < 2 Then
-            Console.Error.WriteLine("usage: SharePoint.exe <port> <data file> [<VersionInfo file>]")
+            Console.Error.WriteLine("usage: SharePoint.exe <port> <data file> [<VersionInfo file> [<certificate .pfx>]]")
             Environment.Exit(2)
         End If
         Store = New cStore(args(1))
         If args.Length > 2 Then VersionInfoFile = args(2)
+        If args.Length > 3 Then Certificate = New Security.Cryptography.X509Certificates.X509Certificate2(args(3), "")
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
         listener.Start()
         Console.WriteLine("Listening on http://127.0.0.1:" & args(0) & "/")
@@ -34,11 +38,22 @@ Module mMain
     Private Sub Serve(ByVal state As Object)
         Dim client As TcpClient = state
         Try
-            Dim stream As NetworkStream = client.GetStream()
+            Dim stream As Stream = client.GetStream()
+            Dim x As New cExchange
             Dim lines() As String = Split(ReadHead(stream), vbCrLf)
             Dim first() As String = Split(lines(0), " ")
             If first.Length < 2 Then Exit Try
-            Dim x As New cExchange
+            If UCase(first(0)) = "CONNECT" AndAlso Certificate IsNot Nothing Then
+                ' The tunnel's request follows inside TLS.
+                WriteAscii(stream, "HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
+                Dim tls As New Net.Security.SslStream(stream)
+                tls.AuthenticateAsServer(Certificate)
+                stream = tls
+                x.Secure = True
+                lines = Split(ReadHead(stream), vbCrLf)
+                first = Split(lines(0), " ")
+                If first.Length < 2 Then Exit Try
+            End If
             x.Method = UCase(first(0))
             For i As Integer = 1 To lines.Length - 1
                 Dim p As Integer = InStr(lines(i), ":")
@@ -80,7 +95,7 @@ Module mMain
     Private Sub Route(ByVal x As cExchange)
         Dim strName As String = LCase(Mid(x.Path, InStrRev(x.Path, "/") + 1))
         If strName = "versioninfo.txt" Then
-            If VersionInfoFile <> "" AndAlso File.Exists(VersionInfoFile) Then
+            If VersionInfoFile <> "" AndAlso File.Exists(VersionInfoFile) AndAlso (x.Secure OrElse Certificate Is Nothing) Then
                 x.Reply(200, "OK", "text/plain", File.ReadAllBytes(VersionInfoFile))
             Else
                 x.Reply(404, "Not Found", "text/plain", "Not Found")
@@ -133,6 +148,8 @@ End Module
 Public Class cExchange
     Public Method As String = ""
     Public Host As String = ""
+    ''' <summary>Whether the request came through a TLS tunnel.</summary>
+    Public Secure As Boolean
     Public Path As String = ""
     Public Operation As String = ""
     Public Headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
