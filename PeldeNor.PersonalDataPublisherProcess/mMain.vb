@@ -1109,9 +1109,10 @@ PROC_ERR:
 
                     ' The old line goes with its "SharePoint URL: " label.
                     If strExistingItemSiteURL <> "" Then
-                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False) & vbCrLf & vbCrLf, "")
-                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False) & vbCrLf, "")
-                        strOrgBody = Replace(strOrgBody, GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False), "")
+                        Dim strOldLine As String = GetEmbeddedURLFormatValue(strExistingItemSiteURL, CaseID, False)
+                        strOrgBody = Replace(strOrgBody, strOldLine & vbCrLf & vbCrLf, "")
+                        strOrgBody = Replace(strOrgBody, strOldLine & vbCrLf, "")
+                        strOrgBody = Replace(strOrgBody, strOldLine, "")
                     End If
                     strNBSP = GetEmbeddedURLFormatValue(strPublishedURL, CaseID, False)
                     ' The plain line always goes first, followed by a blank line, after old copies

@@ -40,20 +40,19 @@ Module mMain
         Try
             Dim stream As Stream = client.GetStream()
             Dim x As New cExchange
-            Dim lines() As String = Split(ReadHead(stream), vbCrLf)
-            Dim first() As String = Split(lines(0), " ")
-            If first.Length < 2 Then Exit Try
-            If UCase(first(0)) = "CONNECT" AndAlso Certificate IsNot Nothing Then
+            Dim requestHead As String = ReadHead(stream)
+            If UCase(requestHead).StartsWith("CONNECT ") AndAlso Certificate IsNot Nothing Then
                 ' The tunnel's request follows inside TLS.
                 WriteAscii(stream, "HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
                 Dim tls As New Net.Security.SslStream(stream)
                 tls.AuthenticateAsServer(Certificate)
                 stream = tls
                 x.Secure = True
-                lines = Split(ReadHead(stream), vbCrLf)
-                first = Split(lines(0), " ")
-                If first.Length < 2 Then Exit Try
+                requestHead = ReadHead(stream)
             End If
+            Dim lines() As String = Split(requestHead, vbCrLf)
+            Dim first() As String = Split(lines(0), " ")
+            If first.Length < 2 Then Exit Try
             x.Method = UCase(first(0))
             For i As Integer = 1 To lines.Length - 1
                 Dim p As Integer = InStr(lines(i), ":")
